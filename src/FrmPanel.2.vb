@@ -1,0 +1,7 @@
+Partial Public Class FrmPanel
+    Inherits System.Windows.Forms.Form
+
+#Region "WinForm Designer"
+#End Region
+
+End Class
