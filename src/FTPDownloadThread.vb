@@ -14,6 +14,14 @@ Public Class FTPDownloadThread
 
     Private ChangeDownloadStatusBarFromThread As ChangeStatusBarDelegate
 
+    Public Sub New(ByVal OwnerForm As FrmPanel, ByVal OwnerWork As String, ByVal File As String)
+        MyBase.New(OwnerForm, OwnerWork)
+        RemoteFile = File
+        ParentData = FindParentData(FTPDownloadWorks, OwnerWork)
+        Server = FindServerData(ParentData.Source)
+        ChangeDownloadStatusBarFromThread = AddressOf OwnerForm.ChangeFTPDwStatusBar
+    End Sub
+
     Public ReadOnly Property FileName() As String
         Get
             Return RemoteFile

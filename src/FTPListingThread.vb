@@ -7,6 +7,13 @@ Public Class FTPListingThread
 
     Private ChangeDownloadStatusBarFromThread As ChangeStatusBarDelegate
 
+    Public Sub New(ByVal OwnerForm As FrmPanel, ByVal OwnerWork As String)
+        MyBase.New(OwnerForm, OwnerWork)
+        ParentData = FindParentData(GlobalData.FTPDownloadWorks, OwnerWork)
+        Server = FindServerData(ParentData.Source)
+        ChangeDownloadStatusBarFromThread = AddressOf OwnerForm.ChangeFTPDwStatusBar
+    End Sub
+
     'Funzione di esecuzione del thread generico di listing
     Public Overrides Sub FTPExecute()
         Dim LocalStream As System.IO.Stream

@@ -13,6 +13,14 @@ Public Class FTPUploadThread
 
     Private ChangeUploadStatusBarFromThread As ChangeStatusBarDelegate
 
+    Public Sub New(ByVal OwnerForm As FrmPanel, ByVal OwnerWork As String, ByVal File As String)
+        MyBase.New(OwnerForm, OwnerWork)
+        LocalFile = File
+        ParentData = FindParentData(FTPUploadWorks, OwnerWork)
+        Server = FindServerData(ParentData.Destination)
+        ChangeUploadStatusBarFromThread = AddressOf OwnerForm.ChangeFTPUpStatusBar
+    End Sub
+
     Public ReadOnly Property FileName() As String
         Get
             Return LocalFile

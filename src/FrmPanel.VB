@@ -112,4 +112,6 @@ Partial Public Class FrmPanel
 
     Private AppDisactivating As Boolean = False
     Private ComboPrevIndex As Integer = -1
+    ' Round-robin position of QueueConsumer_Tick: 0 upload, 1 download, 2 mail.
+    Private QueueCurrent As Integer = 0
 End Class
