@@ -81,7 +81,7 @@ Public Class FrmFTPResources
     End Sub
 
     Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdExit.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
 #End Region

@@ -47,7 +47,7 @@ Public Class FrmRecipients
         Me.Dispose()
     End Sub
     Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdExit.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub CmdOpenBook_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOpenBook.Click
         FrmAddressBook.CallFromRecipients = True

@@ -92,7 +92,7 @@ Public Class FrmSMTPServers
         Me.Dispose()
     End Sub
     Private Sub CmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdExit.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub CleanText()
         TxtName.Text = ""
