@@ -634,9 +634,13 @@ Partial Public Class FrmPanel
         Sender.Credentials = New NetworkCredential(Server.Username, Server.Password)
         Sender.EnableSsl = Server.UseSSL
         ' MaxIdleTime is in milliseconds. A ConnectionLeaseTimeout of 0 closes the pooled
-        ' connection after each send instead of reusing it.
-        Sender.ServicePoint.MaxIdleTime = 25
-        Sender.ServicePoint.ConnectionLeaseTimeout = 0
+        ' connection after each send instead of reusing it. Mono's SmtpClient has no ServicePoint
+        ' and pools nothing: it opens a connection for each send.
+        Try
+            Sender.ServicePoint.MaxIdleTime = 25
+            Sender.ServicePoint.ConnectionLeaseTimeout = 0
+        Catch ex As NotImplementedException
+        End Try
         ' SmtpClient.Timeout is in milliseconds.
         Sender.Timeout = CurrentSettings.Timeout
 
@@ -675,8 +679,9 @@ Partial Public Class FrmPanel
             Message = Message & vbCrLf & "Mail not sent - " & sendingStatus & vbCrLf & "Error cause: attachment not found"
 
         Finally
-            ' Disposing the message also disposes its attachment and releases the file, which must
-            ' happen before the delete or move below.
+            ' Disposing the attachments releases the file, which must happen before the delete or
+            ' move below. Mono's MailMessage.Dispose leaves them open, so they are disposed first.
+            Mail.Attachments.Dispose()
             Mail.Dispose()
         End Try
 
