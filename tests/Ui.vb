@@ -95,6 +95,18 @@ Friend Module Ui
         If Item IsNot Nothing Then CType(Item.Parent, TabControl).SelectedTab = Item
     End Sub
 
+    ''' <summary>
+    ''' Waits for a dialog of Windows Forms itself (a folder browser) and presses its OK.
+    ''' </summary>
+    Public Sub AcceptDialog()
+        Dim Dialog As Form = Nothing
+        WaitFor(Function()
+                    Dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.Visible AndAlso F.GetType().Namespace = "System.Windows.Forms" AndAlso F.GetType().Name <> "MessageBoxForm")
+                    Return Dialog IsNot Nothing
+                End Function)
+        Run(Sub() Dialog.AcceptButton.PerformClick())
+    End Sub
+
     Public Function OpenForm(Of T As Form)() As T
         WaitFor(Function() Application.OpenForms.OfType(Of T)().Any(Function(F) F.Visible))
         Return Run(Function() Application.OpenForms.OfType(Of T)().First())
