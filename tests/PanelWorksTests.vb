@@ -16,24 +16,6 @@ Public Class PanelWorksTests
         Program.Reset()
     End Sub
 
-    Private Shared Function Saved(Of T)(ByVal FileName As String) As Collection(Of T)
-        Dim Data As Object = New Collection(Of T)
-        GlobalData.LoadObjectFromXml(Data, FileName)
-        Return Data
-    End Function
-
-    ''' <summary>
-    ''' Clicks Button and returns the message it shows, or Nothing.
-    ''' </summary>
-    Private Shared Function Press(ByVal Button As Button) As String
-        Dim Count As Integer = Ui.Messages.Count
-        Ui.Run(Sub()
-                   Ui.ShowTab(Button)
-                   Button.PerformClick()
-               End Sub)
-        Return If(Ui.Messages.Count > Count, Ui.LastMessage(), Nothing)
-    End Function
-
     <Fact>
     Public Sub UploadWorkIsAddedValidatedBrowsedSavedStartedAndDeleted()
         Dim Source As String = NewFolder("upsrc")

@@ -63,6 +63,15 @@ Friend Module Program
         Target.GetType().GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' What the program saved in FileName.
+    ''' </summary>
+    Public Function Saved(Of T)(ByVal FileName As String) As Collection(Of T)
+        Dim Data As Object = New Collection(Of T)
+        GlobalData.LoadObjectFromXml(Data, FileName)
+        Return Data
+    End Function
+
     Public Function ReadLog(ByVal FileName As String) As String
         Dim Path As String = IO.Path.Combine(Ui.Dir, FileName)
         Return If(IO.File.Exists(Path), IO.File.ReadAllText(Path), "")

@@ -88,6 +88,36 @@ Friend Module Ui
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Clicks Button, on its tab, and returns the message it shows, or Nothing.
+    ''' </summary>
+    Public Function Press(ByVal Button As Button) As String
+        Dim Count As Integer = Messages.Count
+        Run(Sub()
+                ShowTab(Button)
+                Button.PerformClick()
+            End Sub)
+        Return If(Messages.Count > Count, LastMessage(), Nothing)
+    End Function
+
+    ''' <summary>
+    ''' Clicks a menu item or a button that opens the dialog T, and returns the dialog.
+    ''' </summary>
+    Public Function Open(Of T As Form)(ByVal Item As ToolStripItem, Optional ByVal Button As Button = Nothing) As T
+        Post(Sub()
+                 If Item IsNot Nothing Then Item.PerformClick() Else Button.PerformClick()
+             End Sub)
+        Return OpenForm(Of T)()
+    End Function
+
+    ''' <summary>
+    ''' Closes Dialog with Button, and checks the panel is usable again.
+    ''' </summary>
+    Public Sub CloseWith(ByVal Dialog As Form, ByVal Button As Button)
+        Run(Sub() Button.PerformClick())
+        WaitFor(Function() Dialog.IsDisposed AndAlso Program.Panel.Enabled AndAlso GlobalData.OnlyPanelShown)
+    End Sub
+
     Public Sub ShowTab(ByVal Item As Control)
         Do Until Item Is Nothing OrElse TypeOf Item Is TabPage
             Item = Item.Parent
