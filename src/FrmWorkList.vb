@@ -552,8 +552,7 @@ Public Class FrmWorkList
 
             If SelectedRow.RowIndex <> -1 Then
 
-                ' Column lookup by name ignores case, so "Workname" finds WorkName.
-                Dim Work As String = CType(GridWork.Item("Workname", SelectedRow.RowIndex).Value, String)
+                Dim Work As String = CType(GridWork.Item("WorkName", SelectedRow.RowIndex).Value, String)
 
                 Select Case GlobalData.WorklistShown
                     Case GlobalData.Services.FTPUpload

@@ -24,7 +24,13 @@ Public Class Log
     ''' Opens the file in the system's viewer for text files.
     ''' </summary>
     Public Sub Show()
-        If My.Computer.FileSystem.FileExists(PrFilePath) Then Process.Start(PrFilePath)
+        If Not My.Computer.FileSystem.FileExists(PrFilePath) Then Return
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            ' Mono opens no document by itself: xdg-open hands it to the desktop's viewer.
+            Process.Start("xdg-open", """" & PrFilePath.Replace("\", "/") & """")
+        Else
+            Process.Start(PrFilePath)
+        End If
     End Sub
 
     Public Sub Delete()

@@ -41,7 +41,7 @@ Friend Module Ui
                     Messages.Add(Text)
                 End SyncLock
                 Dim Buttons = Frm.Controls.OfType(Of Button)().ToList()
-                Dim Chosen = If(Buttons.FirstOrDefault(Function(B) B.DialogResult = Answer), Buttons.First())
+                Dim Chosen = If(Buttons.FirstOrDefault(Function(B) B.Text = Answer.ToString()), Buttons.First())
                 Chosen.PerformClick()
             End If
         Next
@@ -68,11 +68,20 @@ Friend Module Ui
         Invoker.BeginInvoke(Action)
     End Sub
 
+    ''' <summary>
+    ''' Waits until Condition holds on the program's thread; a condition that throws is retried.
+    ''' </summary>
     Public Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 20)
         Dim Limit As Date = Now.AddSeconds(Seconds)
-        Do Until Run(Condition)
+        Dim Last As Exception = Nothing
+        Do
             If Errors.Count > 0 Then Throw New Exception("Error in the program", Errors(0))
-            If Now > Limit Then Throw New TimeoutException("Condition not met in " & Seconds & " s")
+            Try
+                If Run(Condition) Then Return
+            Catch ex As Exception
+                Last = ex
+            End Try
+            If Now > Limit Then Throw New TimeoutException("Condition not met in " & Seconds & " s", Last)
             Thread.Sleep(100)
         Loop
     End Sub
@@ -115,7 +124,7 @@ Friend Module Ui
     ''' </summary>
     Public Sub CloseWith(ByVal Dialog As Form, ByVal Button As Button)
         Run(Sub() Button.PerformClick())
-        WaitFor(Function() Dialog.IsDisposed AndAlso Program.Panel.Enabled AndAlso GlobalData.OnlyPanelShown)
+        WaitFor(Function() (Dialog.IsDisposed OrElse Not Dialog.Visible) AndAlso Program.Panel.Enabled AndAlso GlobalData.OnlyPanelShown)
     End Sub
 
     Public Sub ShowTab(ByVal Item As Control)
