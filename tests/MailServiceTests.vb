@@ -46,6 +46,11 @@ Public Class MailServiceTests
         Assert.Contains("new.evt", Srv.Printed)
         Assert.DoesNotContain("old.evt", Srv.Printed)
         Assert.Equal(2, Ui.Run(Function() MailWorks(0).GetSentFilesNumber()))
+
+        ' The deleted file is forgotten: a new one of the same name is sent again.
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "new.evt"), "aftershock")
+        Ui.WaitFor(Function() Regex.Matches(ReadLog(FileNames.MailLog), "File deleted").Count = 2, 30)
+        Assert.Equal(4, Ui.Run(Function() MailWorks(0).GetSentFilesNumber()))
     End Sub
 
     <Fact>
