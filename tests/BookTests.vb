@@ -3,17 +3,12 @@
 ''' </summary>
 <Collection("Program")>
 Public Class BookTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Public Sub New()
-        Program.Reset()
         Save(New Collection(Of AddBookEntry) From {New AddBookEntry With {.Address = "one@example.org"}, New AddBookEntry With {.Address = "two@example.org"}}, FileNames.AddressBook)
         Save(New Collection(Of MailWork) From {New MailWork With {.Name = "Mails", .Recipients = New Collection(Of String) From {"two@example.org"}}}, FileNames.MailWorks)
         Program.Start()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Program.Reset()
     End Sub
 
     <Fact>

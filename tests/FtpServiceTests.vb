@@ -5,17 +5,13 @@ Imports System.Reflection
 ''' </summary>
 <Collection("Program")>
 Public Class FtpServiceTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly Remote As String = NewFolder("remote")
     Private ReadOnly Srv As Server = Server.Ftp(Remote)
 
-    Public Sub New()
-        Program.Reset()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Program.Reset()
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         Srv.Dispose()
     End Sub
 

@@ -3,17 +3,13 @@
 ''' </summary>
 <Collection("Program")>
 Public Class MailServiceTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Private ReadOnly Srv As Server = Server.Smtp()
     Private ReadOnly Folder As String = NewFolder("mail")
 
-    Public Sub New()
-        Program.Reset()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Program.Reset()
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         Srv.Dispose()
     End Sub
 

@@ -5,15 +5,7 @@ Imports System.Reflection
 ''' </summary>
 <Collection("Program")>
 Public Class MenuTests
-    Implements IDisposable
-
-    Public Sub New()
-        Program.Reset()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Program.Reset()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub OptionsApplyValidateCancelAndOk()

@@ -4,16 +4,11 @@
 ''' </summary>
 <Collection("Program")>
 Public Class PanelWorksTests
-    Implements IDisposable
+    Inherits ProgramTest
 
     Public Sub New()
-        Program.Reset()
         Save(New Collection(Of FTPSource) From {New FTPSource With {.Name = "Station", .Address = "127.0.0.1/in", .UserName = "u"}}, FileNames.FtpSources)
         Save(New Collection(Of SMTPServer) From {New SMTPServer With {.Name = "Mailer", .Address = "127.0.0.1"}}, FileNames.SMTPServers)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Program.Reset()
     End Sub
 
     <Fact>

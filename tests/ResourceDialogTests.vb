@@ -4,15 +4,7 @@
 ''' </summary>
 <Collection("Program")>
 Public Class ResourceDialogTests
-    Implements IDisposable
-
-    Public Sub New()
-        Program.Reset()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Program.Reset()
-    End Sub
+    Inherits ProgramTest
 
     <Fact>
     Public Sub FtpResourcesAreEditedAndRenamesAndDeletesReachTheWorks()

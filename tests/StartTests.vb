@@ -1,9 +1,6 @@
 <Collection("Program")>
 Public Class StartTests
-    Public Sub New()
-        Program.Reset()
-    End Sub
-
+    Inherits ProgramTest
     <Fact>
     Public Sub StartShowsSavedDataAndServiceStates()
         Save(New Collection(Of FTPSource) From {New FTPSource With {.Name = "Station", .Address = "127.0.0.1:2121", .UserName = "u"}}, FileNames.FtpSources)

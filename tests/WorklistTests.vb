@@ -6,15 +6,7 @@ Imports System.Reflection
 ''' </summary>
 <Collection("Program")>
 Public Class WorklistTests
-    Implements IDisposable
-
-    Public Sub New()
-        Program.Reset()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Program.Reset()
-    End Sub
+    Inherits ProgramTest
 
     Private Shared Function Column(ByVal Grid As DataGridView, ByVal Name As String) As List(Of String)
         Return Ui.Run(Function() Grid.Rows.Cast(Of DataGridViewRow).Select(Function(R) CStr(R.Cells(Name).Value)).ToList())
