@@ -17,9 +17,10 @@ Public Class MailWork
     Private PrState As Boolean = False
     Private PrIsWaiting As Boolean = False
     ''' <summary>
-    ''' Full paths of the files already seen in CheckFolder; only the others are sent.
+    ''' Full paths of the files already seen in CheckFolder; only the others are sent. Worker
+    ''' threads forget files in it, so it is locked.
     ''' </summary>
-    Private KnownFiles As New Collection(Of String)
+    Private ReadOnly KnownFiles As New Collection(Of String)
     Private NewFiles As New Collection(Of String)
     Private SentFiles As Integer
 
@@ -28,11 +29,14 @@ Public Class MailWork
     ''' With AddAtStart none is known, and the files already there are sent at the next tick.
     ''' </summary>
     Public Sub StartWork()
-        KnownFiles.Clear()
-        If Not PrAddAtStart Then
-            KnownFiles = GetNewFiles()
-        End If
+        SyncLock KnownFiles
+            KnownFiles.Clear()
+        End SyncLock
         NewFiles = New Collection(Of String)
+        If Not PrAddAtStart Then
+            GetNewFiles()
+            UpdateKnownFiles()
+        End If
     End Sub
 
     ''' <summary>
@@ -41,9 +45,11 @@ Public Class MailWork
     Public Function GetNewFiles() As Collection(Of String)
         NewFiles = New Collection(Of String)
         If My.Computer.FileSystem.DirectoryExists(PrCheckFolder) Then
-            For Each File As String In My.Computer.FileSystem.GetFiles(PrCheckFolder)
-                If Not KnownFiles.Contains(File) Then NewFiles.Add(File)
-            Next
+            SyncLock KnownFiles
+                For Each File As String In My.Computer.FileSystem.GetFiles(PrCheckFolder)
+                    If Not KnownFiles.Contains(File) Then NewFiles.Add(File)
+                Next
+            End SyncLock
         End If
         Return NewFiles
     End Function
@@ -52,9 +58,11 @@ Public Class MailWork
     ''' Called once the threads of the files from GetNewFiles are made: those files are known.
     ''' </summary>
     Public Sub UpdateKnownFiles()
-        For Each File As String In NewFiles
-            KnownFiles.Add(File)
-        Next
+        SyncLock KnownFiles
+            For Each File As String In NewFiles
+                KnownFiles.Add(File)
+            Next
+        End SyncLock
         NewFiles = New Collection(Of String)
     End Sub
 
@@ -62,7 +70,9 @@ Public Class MailWork
     ''' After the file was deleted or moved it is forgotten, so a new file of that name is sent.
     ''' </summary>
     Public Sub CancelFromKnownFiles(ByVal FilePath As String)
-        KnownFiles.Remove(FilePath)
+        SyncLock KnownFiles
+            KnownFiles.Remove(FilePath)
+        End SyncLock
     End Sub
 
     Public Sub NotifyFileSending()
