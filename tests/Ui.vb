@@ -90,11 +90,8 @@ Friend Module Ui
     ''' Selects the item of the list and clicks the button, on the tab that holds them.
     ''' </summary>
     Public Sub Click(ByVal List As ListBox, ByVal Index As Integer, ByVal Button As Button)
-        Run(Sub()
-                ShowTab(Button)
-                List.SelectedIndex = Index
-                Button.PerformClick()
-            End Sub)
+        Run(Sub() List.SelectedIndex = Index)
+        Press(Button)
     End Sub
 
     ''' <summary>
