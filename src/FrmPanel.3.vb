@@ -264,7 +264,6 @@ Partial Public Class FrmPanel
             e.Cancel = True
             TrayIcon.Visible = True
             Me.Visible = False
-            Me.ShowInTaskbar = False
         ElseIf TotalThreads > 0 Then
             Answer = MsgBox("There are some queueing threads." & vbNewLine & "Are you sure to exit?", _
                             MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo)

@@ -46,11 +46,12 @@ Partial Public Class FrmPanel
         Me.Dispose()
     End Sub
     ''' <summary>
-    ''' Swaps tray presence for taskbar presence, so the tool shows in exactly one place at a time.
+    ''' Swaps tray presence for taskbar presence, so the tool shows in exactly one place at a time: a
+    ''' hidden form has no taskbar entry. ShowInTaskbar stays as it is, as Mono recreates the handle
+    ''' when it changes and runs Load again.
     ''' </summary>
     Private Sub Restore()
         Me.TrayIcon.Visible = False
-        Me.ShowInTaskbar = True
         Me.Visible = True
     End Sub
 

@@ -152,9 +152,9 @@ Module GlobalData
 
     Public Function NameExistsGrid(ByVal Name As String, ByVal Grid As DataGridView, ByVal Column As String) As Boolean
         For Itm As Integer = 0 To Grid.Rows.Count - 1
-            ' CurrentRow must be set. Its row is skipped so a row keeping its own name is not a
-            ' duplicate.
-            If Not Itm = Grid.CurrentRow.Index Then
+            ' The selected row is the one being edited. It is skipped so a row keeping its own
+            ' name is not a duplicate.
+            If Not Itm = Grid.SelectedRows(0).Index Then
                 If Grid(Column, Itm).Value = Name Then Return True
             End If
         Next

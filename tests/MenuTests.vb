@@ -95,12 +95,23 @@ Public Class MenuTests
 
     <Fact>
     Public Sub TrayHidesThePanelRestoresItAndAsksBeforeExitWithQueuedThreads()
+        Save(New Collection(Of FTPWork) From {New FTPWork With {.Name = "Up"}}, FileNames.FtpUploadWorks)
         Program.Start(New ProgramSettings With {.MinTray = True, .StartupLogo = False})
+        Dim Title As String = Ui.Run(Function() Panel.Text)
+        Dim Work As FTPWork = FTPUploadWorks.Single()
+        Ui.Press(Panel.CmdFTPUpWorklist)
+        Dim List As FrmWorkList = Ui.OpenForm(Of FrmWorkList)()
         Ui.Run(Sub() Panel.Close())
-        Assert.Equal({False, True}, Ui.Run(Function() {Panel.Visible, Panel.TrayIcon.Visible}))
+        ' The panel stays hidden while the message loop runs, and is not loaded again.
+        Threading.Thread.Sleep(1500)
+        Assert.Equal({False, True, False}, Ui.Run(Function() {Panel.Visible, Panel.TrayIcon.Visible, List.Visible}))
+        Assert.Single(Regex.Matches(ReadLog("UploadLog.txt"), "SEISMONET started"))
 
         Ui.Run(Sub() ClickTray(0))
-        Assert.Equal({True, False}, Ui.Run(Function() {Panel.Visible, Panel.TrayIcon.Visible}))
+        Threading.Thread.Sleep(1500)
+        Assert.Equal({True, False, True}, Ui.Run(Function() {Panel.Visible, Panel.TrayIcon.Visible, List.Visible}))
+        Assert.Equal(Title, Ui.Run(Function() Panel.Text))
+        Assert.Same(Work, FTPUploadWorks.Single())
 
         ' With queued threads, closing without the tray asks first, and so does Exit.
         Ui.Run(Sub()

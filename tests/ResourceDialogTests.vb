@@ -16,13 +16,20 @@ Public Class ResourceDialogTests
 
         Ui.Press(Dialog.CmdAdd)
         Assert.Equal("Name is required", Ui.Press(Dialog.CmdSave))
+        ' Right after Add, the name of the row that was current before is refused.
+        Ui.Run(Sub() Dialog.TxtName.Text = "Old")
+        Assert.Equal("Name already in use", Ui.Press(Dialog.CmdSave))
         Ui.Run(Sub() Dialog.TxtName.Text = "New")
         Assert.Equal("Address is required", Ui.Press(Dialog.CmdSave))
         Ui.Run(Sub() Dialog.TxtAddress.Text = "127.0.0.2")
         Assert.Equal("Username is required", Ui.Press(Dialog.CmdSave))
         Ui.Run(Sub() Dialog.TxtUsername.Text = "user")
         Assert.Null(Ui.Press(Dialog.CmdSave))
+        ' The new row, edited and saved again, keeps its own name.
+        Ui.Run(Sub() Dialog.TxtAddress.Text = "127.0.0.3")
+        Assert.Null(Ui.Press(Dialog.CmdSave))
         Assert.Equal({"New", "Old"}, Saved(Of FTPSource)(FileNames.FtpSources).Select(Function(S) S.Name))
+        Assert.Equal("127.0.0.3", Saved(Of FTPSource)(FileNames.FtpSources)(0).Address)
         Assert.Equal({"New", "Old"}, Ui.Run(Function() Panel.CmbFTPUpDest.Items.Cast(Of String).ToList()))
 
         ' A rename, answered Yes, renames the resource in the works.
@@ -62,18 +69,24 @@ Public Class ResourceDialogTests
 
         Ui.Press(Dialog.CmdAdd)
         Assert.Equal("25", Ui.Run(Function() Dialog.TxtPort.Text))
+        ' Right after Add, the name of the row that was current before is refused.
         Ui.Run(Sub()
-                   Dialog.TxtName.Text = "Relay"
+                   Dialog.TxtName.Text = "Old"
                    Dialog.TxtServer.Text = "127.0.0.1"
                    Dialog.TxtUsername.Text = "user"
                    Dialog.TxtSender.Text = "not an address"
                End Sub)
+        Assert.Equal("Name already in use", Ui.Press(Dialog.CmdSave))
+        Ui.Run(Sub() Dialog.TxtName.Text = "Relay")
         Assert.Equal("Sender must to be a valid email address", Ui.Press(Dialog.CmdSave))
         Ui.Run(Sub()
                    Dialog.TxtSender.Text = "seismo@example.org"
                    Dialog.TxtPort.Text = "65536"
                End Sub)
         Assert.Equal("Port number not valid", Ui.Press(Dialog.CmdSave))
+        Ui.Run(Sub() Dialog.TxtPort.Text = "2524")
+        Assert.Null(Ui.Press(Dialog.CmdSave))
+        ' The new row, edited and saved again, keeps its own name.
         Ui.Run(Sub() Dialog.TxtPort.Text = "2525")
         Assert.Null(Ui.Press(Dialog.CmdSave))
         Dim Relay As SMTPServer = Saved(Of SMTPServer)(FileNames.SMTPServers)(0)
