@@ -50,7 +50,7 @@ Public Class FTPDownloadThread
 
         Try
             'Inizializza l'FTPClient
-            InitializeFTPClient("ftp://" & Server.Address & "/" & RemoteFile, "RETR")
+            InitializeFTPClient("ftp://" & Server.Address & "/" & Uri.EscapeDataString(RemoteFile), "RETR")
             Try
                 FTPResponse = FTPClient.GetResponse
 
@@ -74,8 +74,9 @@ Public Class FTPDownloadThread
                     'Apre lo stream e crea il file in locale
                     Try
                         ' FileMode.Create replaces any local file of the same name. GetLocalPath
-                        ' throws IOException before anything is created, and the handler below
-                        ' logs it as a download error.
+                        ' throws IOException before anything is created; a file that can't be
+                        ' written, or a name a path can't hold, throws too. The handler below logs
+                        ' them as a download error.
                         FileStream = New FileStream(GetLocalPath(), FileMode.Create)
 
                         Progress = 0
@@ -104,8 +105,8 @@ Public Class FTPDownloadThread
                             MyForm.Invoke(ChangeDownloadStatusBarFromThread, New Object() {"Download aborted - " & ThreadStatusString})
                             LogString = LogString & vbNewLine & "Download aborted - " & ThreadStatusString
                         End If
-                    Catch ex As IOException
-                        'Il file è in uso
+                    Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException Or TypeOf ex Is ArgumentException
+                        'Il file è in uso o non si può scrivere
                         MyForm.Invoke(ChangeDownloadStatusBarFromThread, New Object() {"Download error - " & ThreadStatusString})
                         LogString = LogString & vbNewLine & "Download error - " & ThreadStatusString & " - Error: " & ex.Message
                     End Try
@@ -212,7 +213,7 @@ Public Class FTPDownloadThread
 
         ThreadStatusString = "Work:" & ParentData.Name & "; File: " & RemoteFile
         Try
-            InitializeFTPClient("ftp://" & Server.Address & "/" & RemoteFile, "DELE")
+            InitializeFTPClient("ftp://" & Server.Address & "/" & Uri.EscapeDataString(RemoteFile), "DELE")
             ' Getting the response is what runs the command. A refusal from the server arrives as
             ' a WebException.
             FTPResponse = FTPClient.GetResponse
@@ -240,7 +241,7 @@ Public Class FTPDownloadThread
         Try
             ' RENAME with RenameTo moves the file on the server, into MoveFolder under the same
             ' name.
-            InitializeFTPClient("ftp://" & Server.Address & "/" & RemoteFile, "RENAME")
+            InitializeFTPClient("ftp://" & Server.Address & "/" & Uri.EscapeDataString(RemoteFile), "RENAME")
 
             FTPClient.RenameTo = ParentData.MoveFolder & "/" & RemoteFile
             FTPResponse = FTPClient.GetResponse

@@ -80,12 +80,13 @@ Public Class FTPListingThread
                         For x = 0 To FilesName.Count - 1
 
                             ' In a Unix-style listing a leading "d" marks a directory. Directories
-                            ' are skipped, not traversed.
+                            ' are skipped, not traversed, and so is a line with no name field, such
+                            ' as the "total" line.
                             LinuxListing = CStr(FilesName.Item(x).GetValue(0)).StartsWith("d")
 
-                            If LinuxListing = False Then
+                            If LinuxListing = False AndAlso FilesName.Item(x).Length > 8 Then
                                 'Scarica il file
-                                If TotalDownThreadsPerListing <= GlobalData.CurrentSettings.MaxThreadPerTask Then
+                                If TotalDownThreadsPerListing < GlobalData.CurrentSettings.MaxThreadPerTask Then
                                     FileName = GetNameFromList(FilesName.Item(x))
 
                                     'Crea un nuovo thread

@@ -66,9 +66,10 @@ Public MustInherit Class FTPThread
     Public Function GetProgress() As Integer
         ' A Size of -1 means the size is unknown, and -1 is passed on instead of a percentage.
         If Size = -1 Then Return -1
-        ' "/" divides as Double and Convert.ToInt32 rounds, e.g. Progress 1 of Size 3 gives
-        ' 33. A Size of 0 makes Convert.ToInt32 throw OverflowException.
-        Return Convert.ToInt32(Progress * 100 / Size)
+        ' The product is a Double, so a file over 21 MB does not overflow Integer. "/" divides as
+        ' Double and Convert.ToInt32 rounds, e.g. Progress 1 of Size 3 gives 33. A Size of 0 makes
+        ' Convert.ToInt32 throw OverflowException.
+        Return Convert.ToInt32(Progress * 100.0 / Size)
     End Function
 
     Public Sub Start()

@@ -54,11 +54,11 @@ Public Class FTPUploadThread
 
         Try
             'Inizializziamo l'FTPClient
-            InitializeFTPClient("ftp://" & Server.Address & "/" & RemoteName, "STOR")
+            InitializeFTPClient("ftp://" & Server.Address & "/" & Uri.EscapeDataString(RemoteName), "STOR")
             Try
                 ' FileShare.None locks the file for the whole transfer. A file still held open by
-                ' another process raises IOException, and it is logged as an upload error instead
-                ' of being sent half-written.
+                ' another process raises IOException, and a read-only one UnauthorizedAccessException;
+                ' either is logged as an upload error instead of being sent half-written.
                 FileStream = New FileStream(LocalFile, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
 
                 FileSize = CInt(My.Computer.FileSystem.GetFileInfo(LocalFile).Length)
@@ -88,9 +88,12 @@ Public Class FTPUploadThread
                         Progress += ByteRead
                     Loop
 
-                    ' Only a loop that reached end of file counts as uploaded, so only then does
-                    ' the post action run.
+                    ' Only a loop that reached end of file, and a transfer the server confirms once
+                    ' the stream is closed, count as uploaded, so only then does the post action
+                    ' run. A refusal arrives as a WebException.
                     If MustAbort = False Then
+                        LocalStream.Close()
+                        FTPClient.GetResponse.Close()
                         'File uploadato
                         FileUploaded = True
                         MyForm.Invoke(ChangeUploadStatusBarFromThread, New Object() {"File uploaded - " & StatusBarString})
@@ -106,8 +109,8 @@ Public Class FTPUploadThread
                     MyForm.Invoke(ChangeUploadStatusBarFromThread, New Object() {"Upload error - " & StatusBarString})
                     LogString = LogString & vbNewLine & "Upload error - " & ThreadStatusString & " - Error: " & ex.Message
                 End Try
-            Catch ex As IOException
-                'Il file è in uso
+            Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException
+                'Il file è in uso o non si può aprire
                 MyForm.Invoke(ChangeUploadStatusBarFromThread, New Object() {"Upload error - " & StatusBarString})
                 LogString = LogString & vbNewLine & "Upload error - " & ThreadStatusString & " - Error: " & ex.Message
             End Try

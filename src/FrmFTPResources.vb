@@ -74,6 +74,7 @@ Public Class FrmFTPResources
 
     Private Sub FrmFTPsources_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Refreshes the panel so it shows names changed or deleted in this window.
+        FTPSources = SavedEntries(FTPSources, Function(S) S.Name)
         FrmPanel.PopulateFTPSourcesCombo()
         AdjustPanel()
         OnlyPanelShown = True
@@ -295,7 +296,7 @@ Public Class FrmFTPResources
 
     'salvataggio su file
     Private Sub SaveSources()
-        SaveObjectToXml(FTPSources, "FTPSources.xml")
+        SaveObjectToXml(SavedEntries(FTPSources, Function(S) S.Name), "FTPSources.xml")
     End Sub
 
     Private Function CheckWorks() As Boolean

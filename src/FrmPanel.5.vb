@@ -155,9 +155,9 @@ Partial Public Class FrmPanel
         Dim Pos As Point = New Point(CmbMailServer.PointToClient(Cursor.Position))
         Dim StartPoint As Point = New Point(Pos.X, Pos.Y + Cursor.Size.Height - 10)
 
-        ' Index is used directly on SMTPServers. It matches only while PopulateSMTPServersCombo
-        ' skipped no blank-named server.
-        ComboToolTip.Show(SMTPServers.Item(Index).Address, CmbMailServer, StartPoint, 1000)
+        ' The server is found by the item's name: PopulateSMTPServersCombo skips blank-named
+        ' servers, so Index need not be a position in SMTPServers.
+        ComboToolTip.Show(FindServerData(CmbMailServer.Items(Index)).Address, CmbMailServer, StartPoint, 1000)
     End Sub
 
     Private Sub CmbMailServer_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbMailServer.DropDownClosed
@@ -260,16 +260,15 @@ Partial Public Class FrmPanel
         Dim Pos As Integer
 
         ' Example: "^ev1.txt$|^ev2.txt$" adds "ev1.txt" and "ev2.txt" and returns True.
-        ' "^ev1.txt$|ev2" returns False, but "ev1.txt" has already been added. Names are taken
-        ' literally, so an escaped dot stays as a backslash followed by a dot. An empty pattern
-        ' returns False.
+        ' "^ev1.txt$|ev2" returns False, but "ev1.txt" has already been added. Names are
+        ' unescaped, so "^ev1\.txt$" adds "ev1.txt" too. An empty pattern returns False.
         Do
             If Pattern.StartsWith("^") Then
                 Pattern = Pattern.Remove(0, 1)
                 Pos = Pattern.IndexOf("$")
 
                 If Pos <> -1 Then
-                    FileNames.Add(Pattern.Substring(0, Pos))
+                    FileNames.Add(Regex.Unescape(Pattern.Substring(0, Pos)))
                     Pattern = Pattern.Remove(0, Pos + 1)
 
                     If Pattern.Length = 0 Then
@@ -398,10 +397,9 @@ Partial Public Class FrmPanel
 
                 For Cont As Integer = 0 To Files.Count - 1
 
-                    ' Because the test is <=, one pass can add up to MaxThreadPerTask + 1 entries.
-                    ' For example, a limit of 5 allows 6. After that, every remaining file writes
-                    ' one log line.
-                    If GenerateCont <= CurrentSettings.MaxThreadPerTask Then
+                    ' One pass adds up to MaxThreadPerTask entries. After that, every remaining file
+                    ' writes one log line.
+                    If GenerateCont < CurrentSettings.MaxThreadPerTask Then
 
                         If RegexpMatches(IO.Path.GetFileName(Files.Item(Cont)), Work.Pattern) Then
 
@@ -434,7 +432,7 @@ Partial Public Class FrmPanel
             If IsSingleFileRegexp(Work.Pattern, FilesToDouwnload) Then
 
                 ' Genero n sottothread in base al numero di file da scaricare
-                If GenerateCont <= CurrentSettings.MaxThreadPerTask Then
+                If FilesToDouwnload.Count <= CurrentSettings.MaxThreadPerTask Then
                     For Cont As Integer = 0 To FilesToDouwnload.Count - 1
 
                         Entry = New FTPDownloadThread(Me, Work.Name, FilesToDouwnload.Item(Cont))
@@ -482,7 +480,10 @@ Partial Public Class FrmPanel
                     Files = MailWorks.Item(Cont).GetNewFiles
 
                     If Files.Count > 0 Then
-                        Call GenerateMailThreads(MailWorks.Item(Cont), MailWorks.Item(Cont).Recipients, Files)
+                        ' Workers change the queue and the counters too, under the same lock.
+                        SyncLock FTPLock
+                            Call GenerateMailThreads(MailWorks.Item(Cont), MailWorks.Item(Cont).Recipients, Files)
+                        End SyncLock
                         ' Known files are updated only after their entries are generated, so the
                         ' next tick does not queue the same files again.
                         MailWorks.Item(Cont).UpdateKnownFiles()
@@ -575,28 +576,31 @@ Partial Public Class FrmPanel
         Dim Cont, ReadyIndex As Integer
         Dim ReadyFound As Boolean
 
-        ReadyFound = False
-        Cont = 0
+        SyncLock FTPLock
 
-        Do While Cont < MailThreads.Count And Not ReadyFound
-            ' A mail entry is eligible only once WritingIsOver is set, even if it is not active.
-            If Not MailThreads(Cont).IsActive AndAlso MailThreads(Cont).WritingIsOver Then
-                ReadyFound = True
-                ReadyIndex = Cont
+            ReadyFound = False
+            Cont = 0
+
+            Do While Cont < MailThreads.Count And Not ReadyFound
+                ' A mail entry is eligible only once WritingIsOver is set, even if it is not active.
+                If Not MailThreads(Cont).IsActive AndAlso MailThreads(Cont).WritingIsOver Then
+                    ReadyFound = True
+                    ReadyIndex = Cont
+                End If
+
+                Cont += 1
+            Loop
+
+            If ReadyFound Then
+                If ActiveThreads < CurrentSettings.MaxActiveThreads Then
+                    MailThreads(ReadyIndex).Start()
+                    Dim t As New Threading.Thread(AddressOf MailWorkerThread)
+                    t.IsBackground = True
+                    t.Start(MailThreads(ReadyIndex))
+                    ActiveThreads += 1
+                End If
             End If
-
-            Cont += 1
-        Loop
-
-        If ReadyFound Then
-            If ActiveThreads < CurrentSettings.MaxActiveThreads Then
-                MailThreads(ReadyIndex).Start()
-                Dim t As New Threading.Thread(AddressOf MailWorkerThread)
-                t.IsBackground = True
-                t.Start(MailThreads(ReadyIndex))
-                ActiveThreads += 1
-            End If
-        End If
+        End SyncLock
     End Sub
 
     Private Sub MailWorkerThread(ByVal Data As Object)
@@ -658,8 +662,9 @@ Partial Public Class FrmPanel
             .BodyEncoding = System.Text.Encoding.UTF8
         End With
 
-        ' The outer handler covers only a missing attachment file. Send failures are caught by the
-        ' inner one, and both paths fall through to the retry logic with Ret = False.
+        ' The outer handlers cover an attachment file that is missing, locked or whose folder is
+        ' gone. Send failures are caught by the inner one, and all paths fall through to the retry
+        ' logic with Ret = False.
         Try
             Mail.Attachments.Add(New Attachment((CType(Data, MailThread)).FileName))
             Try
@@ -678,91 +683,100 @@ Partial Public Class FrmPanel
         Catch ex As IO.FileNotFoundException
             Message = Message & vbCrLf & "Mail not sent - " & sendingStatus & vbCrLf & "Error cause: attachment not found"
 
+        Catch ex As IO.IOException
+            Message = Message & vbCrLf & "Mail not sent - " & sendingStatus & vbCrLf & "Error cause - " & ex.Message
+
         Finally
             ' Disposing the attachments releases the file, which must happen before the delete or
             ' move below. Mono's MailMessage.Dispose leaves them open, so they are disposed first.
             Mail.Attachments.Dispose()
             Mail.Dispose()
+            Sender.Dispose()
         End Try
 
-        If Not Ret Then
-            ' Non si è verificato un successo
+        ' The queue and the counters are shared with the panel's timers and the other workers, so
+        ' they change under FTPLock. Nothing here waits for the panel's thread, which may wait for
+        ' the lock: the status bar is updated with BeginInvoke.
+        SyncLock FTPLock
+            If Not Ret Then
+                ' Non si è verificato un successo
 
-            MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber += 1
+                MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber += 1
 
-            If MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber > CurrWork.FailedAttempts Then
-                ' Tolgo dalla coda
-                Message &= vbCrLf & "Max attempts limit reached - " & sendingStatus
+                If MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber > CurrWork.FailedAttempts Then
+                    ' Tolgo dalla coda
+                    Message &= vbCrLf & "Max attempts limit reached - " & sendingStatus
 
-                ' Dimunuisco il contatore globale dei thread
-                TotalThreads -= 1
+                    ' Dimunuisco il contatore globale dei thread
+                    TotalThreads -= 1
+                Else
+                    ' A retry appends the same object to the end of MailThreads. The Remove further
+                    ' down takes out only the first occurrence, which is the original slot, so the net
+                    ' effect is that the entry moves to the back of the queue. Queue = False keeps the
+                    ' file where it is until a later attempt ends.
+                    CType(Data, MailThread).Block()
+                    MailThreads.Add(CType(Data, MailThread))
+                    Queue = False
+                End If
             Else
-                ' A retry appends the same object to the end of MailThreads. The Remove further
-                ' down takes out only the first occurrence, which is the original slot, so the net
-                ' effect is that the entry moves to the back of the queue. Queue = False keeps the
-                ' file where it is until a later attempt ends.
-                CType(Data, MailThread).Block()
-                MailThreads.Add(CType(Data, MailThread))
-                Queue = False
+                CurrWork.NotifyFileSending()
+
+                Me.BeginInvoke(MexSending, "Mail sent - " & barStatus)
+
+                Message = Message & vbCrLf & "Mail sent - " & sendingStatus
+                ' Qualcuno delle vecchie scritture deve togliersi dalla coda di lavoro
+                TotalThreads -= 1
             End If
-        Else
-            CurrWork.NotifyFileSending()
-
-            Me.Invoke(MexSending, "Mail sent - " & barStatus)
-
-            Message = Message & vbCrLf & "Mail sent - " & sendingStatus
-            ' Qualcuno delle vecchie scritture deve togliersi dalla coda di lavoro
-            TotalThreads -= 1
-        End If
 
 
-        ' Rimuovo comunque dalle threads perchè la funzione è finita
-        restart = MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber
+            ' Rimuovo comunque dalle threads perchè la funzione è finita
+            restart = MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber
 
-        MailThreads.Remove(CType(Data, MailThread))
-        ' This frees a running slot so CheckMailList or CheckFTPList can start another worker on a
-        ' later tick.
-        ActiveThreads = ActiveThreads - 1
+            MailThreads.Remove(CType(Data, MailThread))
+            ' This frees a running slot so CheckMailList or CheckFTPList can start another worker on a
+            ' later tick.
+            ActiveThreads = ActiveThreads - 1
 
-        If Queue Then
-            ' The file stays in place while any other queued entry still carries the same
-            ' FileName, so the last entry to finish for that file does the post action.
-            If Not ExistsMailThreads((CType(Data, MailThread)).FileName) Then
-                ' Non devo togliere il file dalla cartella se ci sono tentativi ancora aperti
-                ' per quel file, o se la cosa è a nuova coda
-                ' vado avanti con lo spostamento/cancellazione file
-                Select Case CurrWork.PostAction
-                    Case PostActions.Delete
-                        ' restart is at most FailedAttempts only after a successful send, so an
-                        ' exhausted file is never deleted. The Move branch has no such check and
-                        ' moves it either way.
-                        If restart <= CurrWork.FailedAttempts Then
+            If Queue Then
+                ' The file stays in place while any other queued entry still carries the same
+                ' FileName, so the last entry to finish for that file does the post action.
+                If Not ExistsMailThreads((CType(Data, MailThread)).FileName) Then
+                    ' Non devo togliere il file dalla cartella se ci sono tentativi ancora aperti
+                    ' per quel file, o se la cosa è a nuova coda
+                    ' vado avanti con lo spostamento/cancellazione file
+                    Select Case CurrWork.PostAction
+                        Case PostActions.Delete
+                            ' restart is at most FailedAttempts only after a successful send, so an
+                            ' exhausted file is never deleted. The Move branch has no such check and
+                            ' moves it either way.
+                            If restart <= CurrWork.FailedAttempts Then
+                                Try
+                                    My.Computer.FileSystem.DeleteFile((CType(Data, MailThread)).FileName)
+                                    Message = Message & vbCrLf & "File deleted - " & sendingStatus
+                                    CurrWork.CancelFromKnownFiles(CType(Data, MailThread).FileName)
+
+                                Catch ex As Exception
+                                    Message = Message & vbCrLf & "File not deleted - " & sendingStatus & " - Error: " & ex.Message
+                                End Try
+                            Else
+                                ' Raggiunti limita massimo di tentativi di invio
+                            End If
+
+                        Case PostActions.Move
                             Try
-                                My.Computer.FileSystem.DeleteFile((CType(Data, MailThread)).FileName)
-                                Message = Message & vbCrLf & "File deleted - " & sendingStatus
+                                My.Computer.FileSystem.MoveFile((CType(Data, MailThread)).FileName, CurrWork.MoveFolder & "\" &
+                                                                System.IO.Path.GetFileName(CType(Data, MailThread).FileName))
+                                Message = Message & vbCrLf & "File moved - " & sendingStatus
                                 CurrWork.CancelFromKnownFiles(CType(Data, MailThread).FileName)
 
                             Catch ex As Exception
-                                Message = Message & vbCrLf & "File not deleted - " & sendingStatus & " - Error: " & ex.Message
+                                Message = Message & vbCrLf & "File not moved - " & sendingStatus & " - Error: " & ex.Message
                             End Try
-                        Else
-                            ' Raggiunti limita massimo di tentativi di invio
-                        End If
 
-                    Case PostActions.Move
-                        Try
-                            My.Computer.FileSystem.MoveFile((CType(Data, MailThread)).FileName, CurrWork.MoveFolder & "\" &
-                                                            System.IO.Path.GetFileName(CType(Data, MailThread).FileName))
-                            Message = Message & vbCrLf & "File moved - " & sendingStatus
-                            CurrWork.CancelFromKnownFiles(CType(Data, MailThread).FileName)
-
-                        Catch ex As Exception
-                            Message = Message & vbCrLf & "File not moved - " & sendingStatus & " - Error: " & ex.Message
-                        End Try
-
-                End Select
+                    End Select
+                End If
             End If
-        End If
+        End SyncLock
 
         MailLog.Write(Message & vbCrLf)
 

@@ -23,7 +23,7 @@ Partial Public Class FrmPanel
                 ' Exit asks for confirmation only while GlobalData.TotalThreads is above zero;
                 ' otherwise it closes at once.
                 If GlobalData.TotalThreads > 0 Then
-                    ItemRes = MsgBox("There are some queueing threads." & ControlChars.NewLine & "Are you sure to exit?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+                    ItemRes = MsgBox("There are some queueing threads." & ControlChars.NewLine & "Are you sure to exit?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                     ' MsgBoxResult.Yes and DialogResult.Yes share the value 6, so comparing the
                     ' integer result against DialogResult holds.
                     If ItemRes = Windows.Forms.DialogResult.Yes Then

@@ -86,6 +86,7 @@ Public Class FrmSMTPServers
     Private Sub FrmSMTPServers_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         ' The panel's server combo and mail fields are rebuilt because servers may have been
         ' added, renamed or deleted.
+        SMTPServers = SavedEntries(SMTPServers, Function(S) S.Name)
         FrmPanel.PopulateSMTPServersCombo()
         FrmPanel.PopulateMailText()
         OnlyPanelShown = True
@@ -313,7 +314,7 @@ Public Class FrmSMTPServers
         Return True
     End Function
     Private Sub SaveServers()
-        SaveObjectToXml(SMTPServers, "SMTPServers.xml")
+        SaveObjectToXml(SavedEntries(SMTPServers, Function(S) S.Name), "SMTPServers.xml")
     End Sub
     Private Function CheckWorks() As Boolean
         ' A rename is detected by comparing the typed name with the grid cell, which still holds

@@ -790,30 +790,32 @@ Public Class FrmWorkList
 
 
         Dim ProgressBarCell As DataGridViewImageCell = CType(GridThread.Item("Progress", Row), DataGridViewImageCell)
+        ' The image drawn last time is disposed once the new one has replaced it.
+        Dim OldImage As Image = ProgressBarCell.Value
         CellImage = New Bitmap(ProgressBarCell.Size.Width, ProgressBarCell.Size.Height - 1)
-        Dim Graph As Graphics = Graphics.FromImage(CellImage)
+        Using Graph As Graphics = Graphics.FromImage(CellImage)
 
-        ' -1 means unknown and draws a full grey bar labelled "Unknown". Otherwise the bar width
-        ' scales with the cell: 45% of a 60 px wide bitmap is 27 px.
-        If Not Percentage = -1 Then
-            ProgBar = New Rectangle(0, 0, ((Percentage * CellImage.Width) / 100), CellImage.Height)
-            Graph.FillRectangle(Brushes.DarkBlue, ProgBar)
-            ProgNum = Percentage.ToString & "%"
-        Else
-            ProgBar = New Rectangle(0, 0, CellImage.Width, CellImage.Height)
-            Graph.FillRectangle(Brushes.LightGray, ProgBar)
-            ProgNum = "Unknown"
-        End If
+            ' -1 means unknown and draws a full grey bar labelled "Unknown". Otherwise the bar width
+            ' scales with the cell: 45% of a 60 px wide bitmap is 27 px.
+            If Not Percentage = -1 Then
+                ProgBar = New Rectangle(0, 0, ((Percentage * CellImage.Width) / 100), CellImage.Height)
+                Graph.FillRectangle(Brushes.DarkBlue, ProgBar)
+                ProgNum = Percentage.ToString & "%"
+            Else
+                ProgBar = New Rectangle(0, 0, CellImage.Width, CellImage.Height)
+                Graph.FillRectangle(Brushes.LightGray, ProgBar)
+                ProgNum = "Unknown"
+            End If
 
-        ProgNumWidth = Graph.MeasureString(ProgNum, GridThread.Font)
-        ' At 0% no text is drawn, so blank rows show an empty white cell.
-        If Percentage <> 0 Then
-            Graph.DrawString(ProgNum, GridThread.Font, Brushes.Red, (CellImage.Width - ProgNumWidth.Width) / 2, (CellImage.Height - ProgNumWidth.Height) / 2)
-        End If
+            ProgNumWidth = Graph.MeasureString(ProgNum, GridThread.Font)
+            ' At 0% no text is drawn, so blank rows show an empty white cell.
+            If Percentage <> 0 Then
+                Graph.DrawString(ProgNum, GridThread.Font, Brushes.Red, (CellImage.Width - ProgNumWidth.Width) / 2, (CellImage.Height - ProgNumWidth.Height) / 2)
+            End If
+        End Using
 
         ProgressBarCell.Value = CellImage
-
-        Graph.Dispose()
+        If OldImage IsNot Nothing Then OldImage.Dispose()
 
     End Sub
 
@@ -821,20 +823,25 @@ Public Class FrmWorkList
 
         Dim Cont, NewRow As Integer
 
-        For Cont = 0 To GlobalData.MailThreads.Count - 1
+        ' Drawn under FTPLock, as mail workers change the queue under it.
+        SyncLock GlobalData.FTPLock
 
-            If GlobalData.MailThreads.Item(Cont).IsActive Then
+            For Cont = 0 To GlobalData.MailThreads.Count - 1
 
-                DrawMailThread(GlobalData.MailThreads.Item(Cont), NewRow)
-                NewRow = NewRow + 1
+                If GlobalData.MailThreads.Item(Cont).IsActive Then
 
-            End If
+                    DrawMailThread(GlobalData.MailThreads.Item(Cont), NewRow)
+                    NewRow = NewRow + 1
 
-        Next
+                End If
 
-        LbLQueue.Text = GlobalData.MailThreads.Count.ToString
-        CleanRows(NewRow)
-        ColorThreadRows()
+            Next
+
+            LbLQueue.Text = GlobalData.MailThreads.Count.ToString
+            CleanRows(NewRow)
+            ColorThreadRows()
+
+        End SyncLock
 
     End Sub
 
@@ -986,7 +993,7 @@ Public Class FrmWorkList
                         ' Lookup and Abort share one lock so the list cannot shift between them.
                         SyncLock GlobalData.FTPLock
                             ListIndex = GetFTPIndexById(CInt(GridThread.Item("ThreadId", SelectedRow).Value), GlobalData.FTPUploadThreads)
-                            GlobalData.FTPUploadThreads.Item(ListIndex).Abort()
+                            If ListIndex <> -1 Then GlobalData.FTPUploadThreads.Item(ListIndex).Abort()
                         End SyncLock
 
                     Case GlobalData.Services.FTPDownload
@@ -994,10 +1001,10 @@ Public Class FrmWorkList
                         SyncLock GlobalData.FTPLock
                             If Not ShowListing Then
                                 ListIndex = GetFTPIndexById(CInt(GridThread.Item("ThreadId", SelectedRow).Value), GlobalData.FTPDownloadThreads)
-                                GlobalData.FTPDownloadThreads.Item(ListIndex).Abort()
+                                If ListIndex <> -1 Then GlobalData.FTPDownloadThreads.Item(ListIndex).Abort()
                             Else
                                 ListIndex = GetFTPIndexById(CInt(GridThread.Item("ThreadId", SelectedRow).Value), GlobalData.FTPListingThreads)
-                                GlobalData.FTPListingThreads.Item(ListIndex).Abort()
+                                If ListIndex <> -1 Then GlobalData.FTPListingThreads.Item(ListIndex).Abort()
                             End If
 
                         End SyncLock
@@ -1012,8 +1019,8 @@ Public Class FrmWorkList
     End Sub
 
     ''' <summary>
-    ''' Returns the position of the thread with this id. When none matches, the loop ends without a
-    ''' Return and the function yields 0, the Integer default.
+    ''' Returns the position of the thread with this id, or -1 when none matches, such as a thread
+    ''' that has just left the list.
     ''' </summary>
     Private Function GetFTPIndexById(ByVal Id As Integer, ByVal List As Collection(Of FTPThread)) As Integer
 
@@ -1024,6 +1031,8 @@ Public Class FrmWorkList
                 Return Cont
             End If
         Next
+
+        Return -1
 
     End Function
 
@@ -1093,23 +1102,27 @@ Public Class FrmWorkList
         Dim Cont As Integer = 0
         Dim LastIndex As Integer
 
-        LastIndex = GlobalData.MailThreads.Count - 1
+        SyncLock GlobalData.FTPLock
 
-        ' Only finished threads are pruned here; active mail threads keep running.
-        While Cont <= LastIndex
+            LastIndex = GlobalData.MailThreads.Count - 1
 
-            If GlobalData.MailThreads.Item(Cont).IsActive = False Then
+            ' Only finished threads are pruned here; active mail threads keep running.
+            While Cont <= LastIndex
 
-                GlobalData.MailThreads.RemoveAt(Cont)
-                GlobalData.TotalThreads = GlobalData.TotalThreads - 1
-                LastIndex = LastIndex - 1
+                If GlobalData.MailThreads.Item(Cont).IsActive = False Then
 
-            Else
-                Cont = Cont + 1
+                    GlobalData.MailThreads.RemoveAt(Cont)
+                    GlobalData.TotalThreads = GlobalData.TotalThreads - 1
+                    LastIndex = LastIndex - 1
 
-            End If
+                Else
+                    Cont = Cont + 1
 
-        End While
+                End If
+
+            End While
+
+        End SyncLock
 
     End Sub
 

@@ -88,9 +88,9 @@ Module GlobalData
             Dim XSrlz As New Xml.Serialization.XmlSerializer(DestinationOb.GetType())
             Dim DataPath As String = Application.StartupPath & "\" & XmlFileName
             If My.Computer.FileSystem.FileExists(DataPath) Then
-                Dim TxtRdr As IO.TextReader = New IO.StreamReader(DataPath)
-                DestinationOb = XSrlz.Deserialize(TxtRdr)
-                TxtRdr.Dispose()
+                Using TxtRdr As IO.TextReader = New IO.StreamReader(DataPath)
+                    DestinationOb = XSrlz.Deserialize(TxtRdr)
+                End Using
             End If
         Catch ex As Exception
             LogFatalError(ex)
@@ -105,9 +105,9 @@ Module GlobalData
         Try
             Dim XSrlz As New Xml.Serialization.XmlSerializer(Data.GetType())
             Dim DataPath As String = Application.StartupPath & "\" & XmlFileName
-            Dim TxtWrtr As IO.TextWriter = New IO.StreamWriter(DataPath, False)
-            XSrlz.Serialize(TxtWrtr, Data)
-            TxtWrtr.Dispose()
+            Using TxtWrtr As IO.TextWriter = New IO.StreamWriter(DataPath, False)
+                XSrlz.Serialize(TxtWrtr, Data)
+            End Using
         Catch ex As Exception
             LogFatalError(ex)
         End Try
@@ -137,6 +137,17 @@ Module GlobalData
             End If
         Next
         Return -1
+    End Function
+
+    ''' <summary>
+    ''' The entries of List whose Key is not empty. An entry added in a dialog has an empty Key
+    ''' until its first Save: it is not written, and it is dropped when the dialog closes.
+    ''' </summary>
+    Public Function SavedEntries(Of T)(ByVal List As Collection(Of T), ByVal Key As Func(Of T, String)) As Collection(Of T)
+        SavedEntries = New Collection(Of T)
+        For Each Entry As T In List
+            If Key(Entry) <> "" Then SavedEntries.Add(Entry)
+        Next
     End Function
 
     Public Function NameExists(ByVal Name As String, ByVal List As ListBox) As Boolean
@@ -240,9 +251,9 @@ Module GlobalData
             ' Only the file name is matched, not its folder.
             If RegexpMatches(IO.Path.GetFileName(FilePaths(Path)), Work.Pattern) Then
                 For Rcpt As Int32 = 0 To Recipients.Count - 1
-                    ' Once the cap is passed, every remaining file and recipient pair writes a log
+                    ' Once the cap is reached, every remaining file and recipient pair writes a log
                     ' line instead of a thread.
-                    If TCnt <= CurrentSettings.MaxThreadPerTask Then
+                    If TCnt < CurrentSettings.MaxThreadPerTask Then
                         Dim NewThread As New MailThread(Work.Name, FilePaths(Path), Recipients(Rcpt))
                         ' A duplicate is skipped and counts toward neither TCnt nor TotalThreads.
                         If Not MailThreadExists(NewThread) Then

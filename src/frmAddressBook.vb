@@ -34,6 +34,7 @@ Public Class FrmAddressBook
     End Sub
 
     Private Sub FrmAddressBook_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        GlobalData.AddressBook = GlobalData.SavedEntries(GlobalData.AddressBook, Function(Entry) Entry.Address)
         If CallFromRecipients = False Then GlobalData.OnlyPanelShown = True
         Me.Dispose()
     End Sub
@@ -68,14 +69,14 @@ Public Class FrmAddressBook
     End Sub
 
     ''' <summary>
-    ''' Turns bare LF characters into CRLF so the multiline box shows the line breaks.
+    ''' Turns bare LF characters into CRLF so the multiline box shows the line breaks; a CRLF stays.
     ''' </summary>
     Private Function AdjustMultiline(ByVal InStr As String) As String
         Dim Bsp(0) As Byte
         Bsp(0) = 10
         Dim sep = System.Text.Encoding.ASCII.GetChars(Bsp)
 
-        Return InStr.Replace(New [String](sep), vbCrLf)
+        Return InStr.Replace(vbCrLf, New [String](sep)).Replace(New [String](sep), vbCrLf)
     End Function
 
     Private Sub LstAddr_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstAddr.SelectedIndexChanged
@@ -187,7 +188,7 @@ Public Class FrmAddressBook
 
         If GlobalData.NameExists(TxtAddress.Text, LstAddr) Then
             MsgBox("Address already in use")
-            TxtName.Focus()
+            TxtAddress.Focus()
             Return False
         End If
 
@@ -195,7 +196,7 @@ Public Class FrmAddressBook
     End Function
 
     Private Sub SaveAddresses()
-        GlobalData.SaveObjectToXml(GlobalData.AddressBook, "AddressBook.xml")
+        GlobalData.SaveObjectToXml(GlobalData.SavedEntries(GlobalData.AddressBook, Function(Entry) Entry.Address), "AddressBook.xml")
 
         If PrCallFromRec = True Then
             FrmRecipients.PopulateBook()

@@ -192,7 +192,7 @@ Partial Public Class FrmPanel
         OptFTPDwDelete.Enabled = True
         OptFTPDwMove.Enabled = True
 
-        TxtFTPDwMove.Enabled = True
+        TxtFTPDwMove.Enabled = OptFTPDwMove.Checked
 
         TxtFTPDwName.BackColor = Color.White
         CmbFTPDwSource.BackColor = Color.White

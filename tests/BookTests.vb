@@ -34,10 +34,13 @@ Public Class BookTests
         Assert.StartsWith("The selected address are currently in use", Ui.Press(Book.CmdSave))
         Assert.Equal({"moved@example.org"}, Saved(Of MailWork)(FileNames.MailWorks).Single().Recipients)
 
-        Ui.Run(Sub() Book.LstAddr.SelectedIndex = 0)
+        ' An entry added and left unsaved is neither written by a delete nor kept once the book is closed.
+        Ui.Press(Book.CmdAdd)
+        Ui.Run(Sub() Book.LstAddr.SelectedIndex = 1)
         Assert.Equal("Are you sure to delete this address?", Ui.Press(Book.CmdDelete))
         Assert.Equal({"one@example.org", "moved@example.org"}, Saved(Of AddBookEntry)(FileNames.AddressBook).Select(Function(E) E.Address))
         Ui.CloseWith(Book, Book.CmdExit)
+        Assert.Equal({"one@example.org", "moved@example.org"}, AddressBook.Select(Function(E) E.Address))
     End Sub
 
     <Fact>

@@ -8,6 +8,7 @@ Public Class FtpServiceTests
     Inherits ProgramTest
 
     Private ReadOnly Remote As String = NewFolder("remote")
+    Private ReadOnly Down As String = NewFolder("down")
     Private ReadOnly Srv As Server = Server.Ftp(Remote)
 
     Public Overrides Sub Dispose()
@@ -24,6 +25,9 @@ Public Class FtpServiceTests
         Dim Local1 As String = NewFolder("up1"), Local2 As String = NewFolder("up2"), Moved As String = NewFolder("moved")
         IO.File.WriteAllText(IO.Path.Combine(Local1, "a.txt"), "event a")
         IO.File.WriteAllText(IO.Path.Combine(Local1, "c.dat"), "other")
+        ' The server refuses d.txt: a folder of that name stands in its place.
+        IO.File.WriteAllText(IO.Path.Combine(Local1, "d.txt"), "event d")
+        IO.Directory.CreateDirectory(IO.Path.Combine(Remote, "d.txt"))
         IO.File.WriteAllText(IO.Path.Combine(Local2, "b.txt"), "event b")
         SaveResource()
         Save(New Collection(Of FTPWork) From {
@@ -46,6 +50,9 @@ Public Class FtpServiceTests
         Assert.True(IO.File.Exists(IO.Path.Combine(Local1, "c.dat")))
         Assert.True(IO.File.Exists(IO.Path.Combine(Moved, "b.txt")))
         Assert.Contains("File uploaded - Work:Del", Log)
+        Assert.Contains("Upload error - Work:Del; File: " & IO.Path.Combine(Local1, "d.txt"), WaitForLog(FileNames.UploadLog, "Upload error"))
+        Ui.WaitFor(Function() TotalThreads = 0)
+        Assert.True(IO.File.Exists(IO.Path.Combine(Local1, "d.txt")))
         Ui.WaitFor(Function() Panel.LblFTPUpStatus.Text.Contains("File uploaded"))
     End Sub
 
@@ -64,9 +71,30 @@ Public Class FtpServiceTests
         Assert.True(IO.File.Exists(IO.Path.Combine(Local, "a.txt")))
     End Sub
 
+    <Fact>
+    Public Sub ALargeUploadShowsItsProgressAndAFileTheServerRefusesIsKept()
+        Dim Local As String = NewFolder("up")
+        Using Big As New IO.FileStream(IO.Path.Combine(Local, "big.dat"), IO.FileMode.Create)
+            Big.SetLength(32 << 20)
+        End Using
+        SaveResource()
+        Save(New Collection(Of FTPWork) From {New FTPWork With {.Name = "Up", .Source = Local, .Pattern = ".", .Destination = "Station", .State = True, .PostAction = PostActions.Delete}}, FileNames.FtpUploadWorks)
+        Program.Start(New ProgramSettings With {.FTPUpState = True, .StartupLogo = False})
+        Ui.Press(Panel.CmdFTPUpWorklist)
+        Dim List As FrmWorkList = Ui.OpenForm(Of FrmWorkList)()
+
+        Click(Panel.LstFTPUp, 0, Panel.CmdTransfer)
+
+        Ui.WaitFor(Function() List.GridThread("FileName", 0).Value = "big.dat")
+        Dim Log As String = WaitForLog(FileNames.UploadLog, "Upload error")
+        Ui.WaitFor(Function() TotalThreads = 0)
+        Assert.DoesNotContain("File uploaded", Log)
+        Assert.True(IO.File.Exists(IO.Path.Combine(Local, "big.dat")))
+    End Sub
+
     Private Sub StartDownload(ByVal Pattern As String, ByVal Action As PostActions, Optional ByVal Settings As ProgramSettings = Nothing)
         SaveResource()
-        Save(New Collection(Of FTPWork) From {New FTPWork With {.Name = "Dw", .Source = "Station", .Pattern = Pattern, .Destination = NewFolder("down"),
+        Save(New Collection(Of FTPWork) From {New FTPWork With {.Name = "Dw", .Source = "Station", .Pattern = Pattern, .Destination = Down,
                                                                .State = True, .PostAction = Action, .MoveFolder = "/done"}}, FileNames.FtpDownloadWorks)
         Dim Start As ProgramSettings = If(Settings, New ProgramSettings With {.StartupLogo = False})
         Start.FTPDwState = True
@@ -113,14 +141,19 @@ Public Class FtpServiceTests
     End Sub
 
     <Fact>
-    Public Sub RemoteNameLeadingOutsideDestinationIsRefused()
+    Public Sub RemoteFilesThatCantBeWrittenLocallyAreLoggedAndKept()
         IO.File.WriteAllText(IO.Path.Combine(Remote, "evil.txt"), "x")
+        ' A folder of the remote file's name stands in Destination.
+        IO.File.WriteAllText(IO.Path.Combine(Remote, "ev.txt"), "x")
+        IO.Directory.CreateDirectory(IO.Path.Combine(Down, "ev.txt"))
 
-        StartDownload("^../evil.txt$", PostActions.Delete)
+        StartDownload("^../evil.txt$|^ev.txt$", PostActions.Delete)
 
-        Assert.Contains("Invalid file name", WaitForLog(FileNames.DownloadLog, "Download error"))
+        Ui.WaitFor(Function() Regex.Matches(ReadLog(FileNames.DownloadLog), "Download error").Count = 2 AndAlso TotalThreads = 0)
+        Assert.Contains("Invalid file name", ReadLog(FileNames.DownloadLog))
         Assert.False(IO.File.Exists(IO.Path.Combine(Ui.Dir, "data", "evil.txt")))
         Assert.True(IO.File.Exists(IO.Path.Combine(Remote, "evil.txt")))
+        Assert.True(IO.File.Exists(IO.Path.Combine(Remote, "ev.txt")))
     End Sub
 
     <Fact>
@@ -133,6 +166,6 @@ Public Class FtpServiceTests
 
         Assert.Contains("has generated too much download threads", WaitForLog(FileNames.DownloadLog, "Listing completed"))
         Ui.WaitFor(Function() TotalThreads = 0)
-        Assert.Equal(2, IO.Directory.GetFiles(FTPDownloadWorks(0).Destination).Length)
+        Assert.Single(IO.Directory.GetFiles(FTPDownloadWorks(0).Destination))
     End Sub
 End Class

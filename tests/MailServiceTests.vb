@@ -13,7 +13,7 @@ Public Class MailServiceTests
         Srv.Dispose()
     End Sub
 
-    Private Sub StartMail(ByVal Work As MailWork, Optional ByVal Port As Integer = 0)
+    Private Sub StartMail(ByVal Work As MailWork, Optional ByVal Port As Integer = 0, Optional ByVal MaxActiveThreads As Integer = 5)
         Save(New Collection(Of SMTPServer) From {New SMTPServer With {.Name = "Local", .Address = "127.0.0.1", .Port = If(Port = 0, Srv.Port, Port),
                                                                      .Sender = "seismo@example.org", .Username = "user", .Password = "secret"}}, FileNames.SMTPServers)
         Work.Name = "Events"
@@ -21,7 +21,7 @@ Public Class MailServiceTests
         Work.Server = "Local"
         Work.State = True
         Save(New Collection(Of MailWork) From {Work}, FileNames.MailWorks)
-        Program.Start(New ProgramSettings With {.MailState = True, .StartupLogo = False})
+        Program.Start(New ProgramSettings With {.MailState = True, .MaxActiveThreads = MaxActiveThreads, .StartupLogo = False})
     End Sub
 
     <Fact>
@@ -72,6 +72,19 @@ Public Class MailServiceTests
         Assert.DoesNotContain("Send attempt n° 3", Log)
         Assert.Contains("Mail not sent", Log)
         Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "new.evt")))
+        Ui.WaitFor(Function() MailThreads.Count = 0 AndAlso TotalThreads = 0 AndAlso ActiveThreads = 0)
+    End Sub
+
+    <Fact>
+    Public Sub AFileWhoseFolderIsGoneIsNotSentAndTheQueueGoesOn()
+        StartMail(New MailWork With {.Pattern = ".", .FailedAttempts = 1, .PostAction = PostActions.Delete,
+                                     .Recipients = New Collection(Of String) From {"one@example.org"}}, MaxActiveThreads:=0)
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "new.evt"), "quake")
+        Ui.WaitFor(Function() MailThreads.Count = 1)
+        IO.Directory.Delete(Folder, True)
+        Ui.Run(Sub() CurrentSettings.MaxActiveThreads = 5)
+
+        Assert.Contains("Mail not sent", WaitForLog(FileNames.MailLog, "Max attempts limit reached"))
         Ui.WaitFor(Function() MailThreads.Count = 0 AndAlso TotalThreads = 0 AndAlso ActiveThreads = 0)
     End Sub
 End Class

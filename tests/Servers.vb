@@ -11,10 +11,15 @@ Friend Class Server
     Private ReadOnly Output As New Text.StringBuilder
 
     ''' <summary>
-    ''' pyftpdlib serving Root, with the login user / secret.
+    ''' pyftpdlib serving Root, with the login user / secret. Its listing starts with a "total" line,
+    ''' as ls -l does, and it reads uploads at 8 MB/s, so that a large one runs for a few seconds.
     ''' </summary>
     Public Shared Function Ftp(ByVal Root As String) As Server
-        Return New Server(Function(P) "-m pyftpdlib -i 127.0.0.1 -p " & P & " -w -d """ & Root & """ -u user -P secret")
+        Return New Server(Function(P) "-c ""import itertools; from pyftpdlib import __main__ as m, filesystems as f, handlers as h; " &
+                              "List = f.AbstractedFS.format_list; f.AbstractedFS.format_list = lambda *a: itertools.chain([b'total 1\r\n'], List(*a)); " &
+                              "h.FTPHandler.dtp_handler = h.ThrottledDTPHandler; h.ThrottledDTPHandler.read_limit = 8 << 20; " &
+                              "import resource; resource.setrlimit(resource.RLIMIT_FSIZE, ((32 << 20) - (32 << 10),) * 2); m.main()"" " &
+                              "-i 127.0.0.1 -p " & P & " -w -d """ & Root & """ -u user -P secret")
     End Function
 
     ''' <summary>
