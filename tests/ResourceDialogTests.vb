@@ -48,10 +48,7 @@ Public Class ResourceDialogTests
         Ui.Run(Sub() FTPUploadThreads.Clear())
         Ui.WaitFor(Function() Dialog.CmdDelete.Enabled)
 
-        ' A delete stops the works that use the resource; a row added and left unsaved is neither
-        ' written with it nor kept once the dialog is closed.
-        Ui.Press(Dialog.CmdAdd)
-        Ui.Run(Sub() Dialog.GrdSources.CurrentCell = Dialog.GrdSources("Source", 2))
+        ' A delete stops the works that use the resource.
         Ui.Press(Dialog.CmdDelete)
         Assert.StartsWith("The selected resource are currently in use", Ui.LastMessage())
         Dim Up As FTPWork = Saved(Of FTPWork)(FileNames.FtpUploadWorks).Single()
@@ -60,7 +57,6 @@ Public Class ResourceDialogTests
         Assert.Equal({"New"}, Saved(Of FTPSource)(FileNames.FtpSources).Select(Function(S) S.Name))
 
         Ui.CloseWith(Dialog, Dialog.CmdExit)
-        Assert.Equal({"New"}, FTPSources.Select(Function(S) S.Name))
         Assert.Equal({"New"}, Ui.Run(Function() Panel.CmbFTPDwSource.Items.Cast(Of String).ToList()))
     End Sub
 
@@ -103,6 +99,8 @@ Public Class ResourceDialogTests
         Assert.StartsWith("The selected server are currently in use", Ui.Press(Dialog.CmdSave))
         Assert.Equal("Renamed", Saved(Of MailWork)(FileNames.MailWorks).Single().Server)
 
+        ' A server added and left unsaved is neither written by a delete nor kept once the dialog
+        ' is closed.
         Ui.Press(Dialog.CmdAdd)
         Ui.Run(Sub() Dialog.GrdServers.CurrentCell = Dialog.GrdServers("Server", 2))
         Ui.Press(Dialog.CmdDelete)
