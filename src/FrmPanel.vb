@@ -7,6 +7,7 @@ Partial Public Class FrmPanel
         InitializeComponent()
     End Sub
 
+#Region "WinForm Designer"
     'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -21,6 +22,7 @@ Partial Public Class FrmPanel
 
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
+#End Region
 
     Friend WithEvents OptFTPDwMove As RadioButton
     Friend WithEvents OptFTPDwDelete As RadioButton

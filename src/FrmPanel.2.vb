@@ -1,7 +1,0 @@
-Partial Public Class FrmPanel
-    Inherits System.Windows.Forms.Form
-
-#Region "WinForm Designer"
-#End Region
-
-End Class
