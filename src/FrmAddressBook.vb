@@ -101,11 +101,10 @@ Public Class FrmAddressBook
 
     Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
         If LstAddr.Items.Count > 0 Then
-            ' An empty row is a new, unsaved entry and is removed without asking. 36 is Yes/No
-            ' with a question icon, and 6 is Yes.
+            ' An empty row is a new, unsaved entry and is removed without asking.
             If Not String.IsNullOrEmpty(LstAddr.SelectedItem) Then
-                Dim response As Integer = MsgBox("Are you sure to delete this address?", 36)
-                If response = 6 Then
+                Dim response As Integer = MsgBox("Are you sure to delete this address?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+                If response = MsgBoxResult.Yes Then
                     DeleteActions()
                 End If
             Else
@@ -196,7 +195,7 @@ Public Class FrmAddressBook
     End Function
 
     Private Sub SaveAddresses()
-        GlobalData.SaveObjectToXml(GlobalData.SavedEntries(GlobalData.AddressBook, Function(Entry) Entry.Address), "AddressBook.xml")
+        GlobalData.SaveObjectToXml(GlobalData.SavedEntries(GlobalData.AddressBook, Function(Entry) Entry.Address), GlobalData.FileNames.AddressBook)
 
         If PrCallFromRec = True Then
             FrmRecipients.PopulateBook()
@@ -212,9 +211,9 @@ Public Class FrmAddressBook
             Dim response As Integer
             Dim Message As String = "The selected address are currently in use by at least one mail work." & Chr(13) & Chr(10)
             Message &= "Do you want to update this address on all works that are using it?" & Chr(13) & Chr(10)
-            response = MsgBox(Message, 52)
+            response = MsgBox(Message, MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation)
 
-            If response = 6 Then
+            If response = MsgBoxResult.Yes Then
                 UpdateMailWorksUsingSource()
             End If
         End If

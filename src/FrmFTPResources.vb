@@ -296,7 +296,7 @@ Public Class FrmFTPResources
 
     'salvataggio su file
     Private Sub SaveSources()
-        SaveObjectToXml(SavedEntries(FTPSources, Function(S) S.Name), "FTPSources.xml")
+        SaveObjectToXml(SavedEntries(FTPSources, Function(S) S.Name), FileNames.FtpSources)
     End Sub
 
     Private Function CheckWorks() As Boolean

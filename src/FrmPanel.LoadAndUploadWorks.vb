@@ -22,9 +22,9 @@ Partial Public Class FrmPanel
         ' The lock and the logs exist before QueueMaker and QueueConsumer start at the end of this
         ' method.
         FTPLock = New Object
-        UploadLog = New Log(Application.StartupPath & "\UploadLog.txt")
-        DownloadLog = New Log(Application.StartupPath & "\DownloadLog.txt")
-        MailLog = New Log(Application.StartupPath & "\MailLog.txt")
+        UploadLog = New Log(Application.StartupPath & "\" & FileNames.UploadLog)
+        DownloadLog = New Log(Application.StartupPath & "\" & FileNames.DownloadLog)
+        MailLog = New Log(Application.StartupPath & "\" & FileNames.MailLog)
         UploadLog.Write("SEISMONET started" & vbNewLine)
         DownloadLog.Write("SEISMONET started" & vbNewLine)
         MailLog.Write("SEISMONET started" & vbNewLine)
@@ -50,32 +50,32 @@ Partial Public Class FrmPanel
 
     Private Sub LoadFTPSources()
 
-        LoadObjectFromXml(FTPSources, "FTPSources.xml")
+        LoadObjectFromXml(FTPSources, FileNames.FtpSources)
 
     End Sub
 
     Private Sub LoadFTPWorks()
 
-        LoadObjectFromXml(FTPUploadWorks, "FTPUpload.xml")
-        LoadObjectFromXml(FTPDownloadWorks, "FTPDownload.xml")
+        LoadObjectFromXml(FTPUploadWorks, FileNames.FtpUploadWorks)
+        LoadObjectFromXml(FTPDownloadWorks, FileNames.FtpDownloadWorks)
 
     End Sub
 
     Private Sub LoadSMTPServers()
 
-        LoadObjectFromXml(SMTPServers, "SMTPServers.xml")
+        LoadObjectFromXml(SMTPServers, FileNames.SMTPServers)
 
     End Sub
 
     Private Sub LoadAddressBook()
 
-        LoadObjectFromXml(AddressBook, "AddressBook.xml")
+        LoadObjectFromXml(AddressBook, FileNames.AddressBook)
 
     End Sub
 
     Private Sub LoadMailWorks()
 
-        LoadObjectFromXml(MailWorks, "MailService.xml")
+        LoadObjectFromXml(MailWorks, FileNames.MailWorks)
 
     End Sub
 
@@ -220,25 +220,25 @@ Partial Public Class FrmPanel
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
         Select Case m.Msg
-            Case 134 ' WM_NCACTIVATE
+            Case WM_NCACTIVATE
                 If Not AppDisactivating And OnlyPanelShown Then
                     ' Forces the activation flag on before the default handler draws the caption.
                     m.WParam = 1
                 End If
 
-            Case 28 ' WM_ACTIVATEAPP
+            Case WM_ACTIVATEAPP
                 ' A non-zero wParam means this application is being activated; zero means another
                 ' application is taking focus.
                 If m.WParam = 1 Then
                     AppDisactivating = False
                     If OnlyPanelShown Then
-                        SendMessage(Me.Handle, 134, 1, 0)
+                        SendMessage(Me.Handle, WM_NCACTIVATE, 1, 0)
                     End If
                 Else
                     AppDisactivating = True
                     ' Sends an inactive caption message so the forced-active drawing above cannot
                     ' leave a highlighted caption after the app loses focus.
-                    SendMessage(Me.Handle, 134, 0, 0)
+                    SendMessage(Me.Handle, WM_NCACTIVATE, 0, 0)
                 End If
         End Select
         MyBase.WndProc(m)
@@ -266,7 +266,7 @@ Partial Public Class FrmPanel
             Me.Visible = False
         ElseIf TotalThreads > 0 Then
             Answer = MsgBox("There are some queueing threads." & vbNewLine & "Are you sure to exit?", _
-                            MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+                            MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo)
             If Answer = vbNo Then e.Cancel = True
         End If
 

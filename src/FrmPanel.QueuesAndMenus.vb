@@ -37,7 +37,7 @@ Partial Public Class FrmPanel
         End If
 
         If Not CheckAttempts(TxtMailRetry.Text) Then
-            MsgBox("Frequency must be between " & 1.ToString & "and " & MaxAttempts.ToString)
+            MsgBox("Frequency must be between " & MinAttempts.ToString & "and " & MaxAttempts.ToString)
             TxtMailRetry.Focus()
 
             Return False
@@ -74,8 +74,8 @@ Partial Public Class FrmPanel
         Dim Tmp As Integer
 
         If Not Integer.TryParse(Value, Tmp) Then Return False
-        ' The accepted range is 1 to MaxAttempts inclusive.
-        If Tmp < 1 Or Tmp > MaxAttempts Then Return False
+        ' The accepted range is MinAttempts to MaxAttempts inclusive.
+        If Tmp < MinAttempts Or Tmp > MaxAttempts Then Return False
         Return True
     End Function
 
@@ -214,7 +214,7 @@ Partial Public Class FrmPanel
         Dim Tmp As Integer
 
         If Not Integer.TryParse(Value, Tmp) Then Return False
-        If Tmp < 1 Or Tmp > MaxFrequency Then Return False
+        If Tmp < MinFrequency Or Tmp > MaxFrequency Then Return False
         Return True
     End Function
 
@@ -342,10 +342,10 @@ Partial Public Class FrmPanel
     Private Sub QueueMaker_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QueueMaker.Tick
 
         If CurrentSettings.FTPUpState Then _
-            Call MakerCheckFTPList(FTPUploadWorks, "U"c)
+            Call MakerCheckFTPList(FTPUploadWorks, FTPTypes.Upload)
 
         If CurrentSettings.FTPDwState Then _
-            Call MakerCheckFTPList(FTPDownloadWorks, "D"c)
+            Call MakerCheckFTPList(FTPDownloadWorks, FTPTypes.Download)
 
         If CurrentSettings.MailState Then _
             Call MakerCheckMailList()
@@ -390,7 +390,7 @@ Partial Public Class FrmPanel
         Dim GenerateCont As Integer = 0
 
 
-        If Type = "U"c Then
+        If Type = FTPTypes.Upload Then
 
             Try
                 Files = My.Computer.FileSystem.GetFiles(Work.Source)
@@ -853,13 +853,13 @@ Partial Public Class FrmPanel
 
     Private Sub MnuRegexpTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuRegexpTest.Click
         Select Case TabMaster.SelectedIndex
-            Case 0
+            Case Services.FTPUpload
                 TestPattern(TxtFTPUpPattern)
 
-            Case 1
+            Case Services.FTPDownload
                 TestPattern(TxtFTPDwPattern)
 
-            Case 2
+            Case Services.MailService
                 TestPattern(TxtMailPattern)
 
         End Select

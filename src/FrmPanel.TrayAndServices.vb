@@ -24,9 +24,7 @@ Partial Public Class FrmPanel
                 ' otherwise it closes at once.
                 If GlobalData.TotalThreads > 0 Then
                     ItemRes = MsgBox("There are some queueing threads." & ControlChars.NewLine & "Are you sure to exit?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
-                    ' MsgBoxResult.Yes and DialogResult.Yes share the value 6, so comparing the
-                    ' integer result against DialogResult holds.
-                    If ItemRes = Windows.Forms.DialogResult.Yes Then
+                    If ItemRes = MsgBoxResult.Yes Then
                         Me.CloseProgram()
                     End If
                 Else
@@ -73,11 +71,11 @@ Partial Public Class FrmPanel
     Private Sub Tab_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabMaster.SelectedIndexChanged
         ' Indexes must follow the tab page order in TabMaster: 0 upload, 1 download, 2 mail.
         Select Case TabMaster.SelectedIndex
-            Case 0 ' FTP Upload
+            Case Services.FTPUpload
                 ShowFTPUp()
-            Case 1 ' FTP Download
+            Case Services.FTPDownload
                 ShowFTPDw()
-            Case 2 ' Mail
+            Case Services.MailService
                 ShowMail()
         End Select
     End Sub

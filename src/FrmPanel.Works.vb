@@ -31,9 +31,7 @@ Partial Public Class FrmPanel
         End If
 
         If Not CheckFrequency(TxtFTPUpFreq.Text) Then
-            ' The lower bound is written as the literal 1 in the message. Only MaxFrequency comes
-            ' from a shared value.
-            MsgBox("Frequency must be between " & 1.ToString & " and " & MaxFrequency.ToString)
+            MsgBox("Frequency must be between " & MinFrequency.ToString & " and " & MaxFrequency.ToString)
             TxtFTPUpFreq.Focus()
             Return False
         End If
@@ -446,7 +444,7 @@ Partial Public Class FrmPanel
         End If
 
         If Not CheckFrequency(TxtFTPDwFreq.Text) Then
-            MsgBox("Frequency must be between " & 1.ToString & " and " & MaxFrequency.ToString)
+            MsgBox("Frequency must be between " & MinFrequency.ToString & " and " & MaxFrequency.ToString)
             TxtFTPDwFreq.Focus()
             Return False
         End If

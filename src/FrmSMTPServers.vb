@@ -169,8 +169,7 @@ Public Class FrmSMTPServers
             ' confirmation.
             If Not GrdServers("Server", GrdServers.SelectedRows(0).Index).Value = "" Then
                 Dim response As Int32 = MsgBox("Are you sure to delete this server?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
-                ' 6 is the MsgBox result for Yes.
-                If response = 6 Then
+                If response = MsgBoxResult.Yes Then
                     DeleteActions()
                 End If
             Else
@@ -185,8 +184,8 @@ Public Class FrmSMTPServers
             Dim message As String = "The selected server are currently in use by at least one Mail work." & vbCrLf
             message &= "Works using this resource will be stopped."
             message &= "Do you want to continue?"
-            Dim response As Int32 = MsgBox(message, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question)
-            If response = 6 Then
+            Dim response As Int32 = MsgBox(message, MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation)
+            If response = MsgBoxResult.Yes Then
                 ' Must run before DeleteSelectedServer, because it reads the name from the
                 ' selected row and list entry, which the delete removes.
                 StopMailWorksUsingSource()
@@ -314,7 +313,7 @@ Public Class FrmSMTPServers
         Return True
     End Function
     Private Sub SaveServers()
-        SaveObjectToXml(SavedEntries(SMTPServers, Function(S) S.Name), "SMTPServers.xml")
+        SaveObjectToXml(SavedEntries(SMTPServers, Function(S) S.Name), FileNames.SMTPServers)
     End Sub
     Private Function CheckWorks() As Boolean
         ' A rename is detected by comparing the typed name with the grid cell, which still holds
@@ -326,13 +325,13 @@ Public Class FrmSMTPServers
                 Dim message As String = "The selected server are currently in use by at least one Mail work." & vbCrLf
                 message &= "If you want to update this server name on all works that are using it choose Yes." & vbCrLf
                 message &= "If you want to leave those works without server and stop them choose No."
-                Dim response As Int32 = MsgBox(message, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Critical + MsgBoxStyle.Question)
-                ' 6 is the MsgBox result for Yes and 7 for No; any other answer, such as Cancel,
-                ' returns False and the save is abandoned.
-                If response = 6 Then
+                Dim response As Int32 = MsgBox(message, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation)
+                ' Any other answer than Yes or No, such as Cancel, returns False and the save is
+                ' abandoned.
+                If response = MsgBoxResult.Yes Then
                     UpdateMailWorksUsingSource()
                     Return True
-                ElseIf response = 7 Then
+                ElseIf response = MsgBoxResult.No Then
                     StopMailWorksUsingSource()
                     Return True
                 Else

@@ -169,10 +169,10 @@ Public Class FrmWorkList
     End Sub
 
     Private Sub FrmWorklist_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        ' Insert-after 0 is HWND_TOP, so activating this list puts the panel at the top of the Z
-        ' order without activating, moving or resizing it. The SWP flags are separate bits, so +
+        ' Activating this list puts the panel at the top of the Z order without activating,
+        ' moving or resizing it. The SWP flags are separate bits, so +
         ' combines them like Or.
-        SetWindowPos(FrmPanel.Handle, 0, 0, 0, 0, 0, SWP_NOACTIVATE + SWP_NOMOVE + SWP_NOSIZE)
+        SetWindowPos(FrmPanel.Handle, HWND_TOP, 0, 0, 0, 0, SWP_NOACTIVATE + SWP_NOMOVE + SWP_NOSIZE)
     End Sub
 
 
@@ -530,12 +530,12 @@ Public Class FrmWorkList
 
             FlashSelection = True
             ' Column 1 is the sent-files count in the mail layout.
-            GridWork.Item(1, RowIndex).Style.SelectionBackColor = Color.FromArgb(255, 230, 255)
+            GridWork.Item(ColToFlash, RowIndex).Style.SelectionBackColor = Color.FromArgb(255, 230, 255)
 
         Else
 
             FlashSelection = False
-            GridWork.Item(1, RowIndex).Style.BackColor = Color.FromArgb(255, 255, 255)
+            GridWork.Item(ColToFlash, RowIndex).Style.BackColor = Color.FromArgb(255, 255, 255)
 
         End If
         TimerFlash.Start()
@@ -674,10 +674,10 @@ Public Class FrmWorkList
         Select Case GlobalData.WorklistShown
 
             Case GlobalData.Services.FTPUpload
-                PopulateFTPThread("U"c)
+                PopulateFTPThread(FTPTypes.Upload)
 
             Case GlobalData.Services.FTPDownload
-                PopulateFTPThread("D"c)
+                PopulateFTPThread(FTPTypes.Download)
 
             Case GlobalData.Services.MailService
                 PopulateMailThread()
@@ -707,16 +707,16 @@ Public Class FrmWorkList
         SyncLock GlobalData.FTPLock
 
             Select Case Type
-                Case "U"c
+                Case FTPTypes.Upload
 
                     ReturnValue = DrawFTPThreads(GlobalData.FTPUploadThreads, Type)
                     NumOfThreads = GlobalData.FTPUploadThreads.Count
-                Case "D"c
+                Case FTPTypes.Download
                     If Not ShowListing Then
                         ReturnValue = DrawFTPThreads(GlobalData.FTPDownloadThreads, Type)
                         NumOfThreads = GlobalData.FTPDownloadThreads.Count
                     Else
-                        ReturnValue = DrawFTPThreads(GlobalData.FTPListingThreads, "L"c)
+                        ReturnValue = DrawFTPThreads(GlobalData.FTPListingThreads, FTPTypes.Listing)
                         NumOfThreads = GlobalData.FTPListingThreads.Count
                     End If
 
@@ -760,13 +760,13 @@ Public Class FrmWorkList
 
         Select Case Type
 
-            Case "L"c
+            Case FTPTypes.Listing
                 GridThread.Item("FileName", Row).Value = ""
 
-            Case "U"c
+            Case FTPTypes.Upload
                 GridThread.Item("FileName", Row).Value = IO.Path.GetFileName(CType(NewRowThread, FTPUploadThread).FileName)
 
-            Case "D"c
+            Case FTPTypes.Download
                 GridThread.Item("FileName", Row).Value = CType(NewRowThread, FTPDownloadThread).FileName
 
         End Select
@@ -1161,10 +1161,10 @@ Public Class FrmWorkList
             ' in FlashCell are 255, a multiple of 5, so the fade lands exactly on 0 after 51
             ' ticks, about one second. A start not divisible by 5 would pass below 0, and FromArgb
             ' would throw.
-            If GridWork.Item(1, RowToFlash).Style.SelectionBackColor.R <> 0 Then
+            If GridWork.Item(ColToFlash, RowToFlash).Style.SelectionBackColor.R <> 0 Then
 
-                Val = GridWork.Item(1, RowToFlash).Style.SelectionBackColor.R
-                GridWork.Item(1, RowToFlash).Style.SelectionBackColor = Color.FromArgb(Val - 5, 230, Val - 5)
+                Val = GridWork.Item(ColToFlash, RowToFlash).Style.SelectionBackColor.R
+                GridWork.Item(ColToFlash, RowToFlash).Style.SelectionBackColor = Color.FromArgb(Val - 5, 230, Val - 5)
 
             Else
 
@@ -1174,10 +1174,10 @@ Public Class FrmWorkList
 
         Else
 
-            If GridWork.Item(1, RowToFlash).Style.BackColor.R <> 0 Then
+            If GridWork.Item(ColToFlash, RowToFlash).Style.BackColor.R <> 0 Then
 
-                Val = GridWork.Item(1, RowToFlash).Style.BackColor.R
-                GridWork.Item(1, RowToFlash).Style.BackColor = Color.FromArgb(Val - 5, 255, Val - 5)
+                Val = GridWork.Item(ColToFlash, RowToFlash).Style.BackColor.R
+                GridWork.Item(ColToFlash, RowToFlash).Style.BackColor = Color.FromArgb(Val - 5, 255, Val - 5)
 
             Else
 

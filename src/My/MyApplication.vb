@@ -18,7 +18,7 @@ Namespace My
 
         Private Sub LoadSettings()
             GlobalData.CurrentSettings = New Seismonet.ProgramSettings()
-            GlobalData.LoadObjectFromXml(GlobalData.CurrentSettings, "Settings.xml")
+            GlobalData.LoadObjectFromXml(GlobalData.CurrentSettings, GlobalData.FileNames.Settings)
         End Sub
 
     End Class
