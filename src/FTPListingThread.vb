@@ -46,23 +46,23 @@ Public Class FTPListingThread
                     Progress = 2
 
                     'Splitta la lista dei file
-                    Dim TemporaryArray(0) As String
+                    Dim Separator(0) As String
                     ' Lines are split on CRLF, and RemoveEmptyEntries drops the blank trailing
                     ' line.
-                    TemporaryArray(0) = vbNewLine
+                    Separator(0) = vbNewLine
                     Dim SeparatedLines As String()
-                    Dim FilesName As New Collections.ObjectModel.Collection(Of String())
+                    Dim LineFields As New Collections.ObjectModel.Collection(Of String())
 
-                    SeparatedLines = Listing.Split(TemporaryArray, StringSplitOptions.RemoveEmptyEntries)
+                    SeparatedLines = Listing.Split(Separator, StringSplitOptions.RemoveEmptyEntries)
 
                     ' The same separator array is reused. Columns padded with runs of spaces
                     ' collapse into single fields.
-                    TemporaryArray(0) = " "
+                    Separator(0) = " "
 
                     Dim LineIndex As Integer
 
                     For LineIndex = 0 To SeparatedLines.Length - 1
-                        FilesName.Add(SeparatedLines(LineIndex).Split(TemporaryArray, StringSplitOptions.RemoveEmptyEntries))
+                        LineFields.Add(SeparatedLines(LineIndex).Split(Separator, StringSplitOptions.RemoveEmptyEntries))
                     Next LineIndex
 
                     ' An abort is checked only once, after the listing has been fully read and
@@ -72,22 +72,22 @@ Public Class FTPListingThread
                         Dim x As Integer
                         Dim NewThread As FTPThread
                         Dim FileName As String
-                        Dim LinuxListing As Boolean
+                        Dim IsDirectory As Boolean
                         Dim MatchRegexp As Boolean
                         Dim TotalDownThreadsPerListing As Integer
 
                         'Legge i file da scaricare
-                        For x = 0 To FilesName.Count - 1
+                        For x = 0 To LineFields.Count - 1
 
                             ' In a Unix-style listing a leading "d" marks a directory. Directories
                             ' are skipped, not traversed, and so is a line with no name field, such
                             ' as the "total" line.
-                            LinuxListing = CStr(FilesName.Item(x).GetValue(0)).StartsWith("d")
+                            IsDirectory = CStr(LineFields.Item(x).GetValue(0)).StartsWith("d")
 
-                            If LinuxListing = False AndAlso FilesName.Item(x).Length > 8 Then
+                            If IsDirectory = False AndAlso LineFields.Item(x).Length > 8 Then
                                 'Scarica il file
                                 If TotalDownThreadsPerListing < GlobalData.CurrentSettings.MaxThreadPerTask Then
-                                    FileName = GetNameFromList(FilesName.Item(x))
+                                    FileName = GetNameFromList(LineFields.Item(x))
 
                                     'Crea un nuovo thread
                                     MatchRegexp = GlobalData.RegexpMatches(FileName, ParentData.Pattern)
@@ -178,17 +178,17 @@ Public Class FTPListingThread
     ''' day, time, name). Later fields are joined back with single spaces, so "a b.txt" is rebuilt
     ''' intact.
     ''' </summary>
-    Private Function GetNameFromList(ByVal List As String()) As String
-        Dim Temporary As String
+    Private Function GetNameFromList(ByVal Fields As String()) As String
+        Dim Name As String
         Dim x As Integer
 
-        Temporary = List(8)
+        Name = Fields(8)
 
-        For x = 9 To List.GetUpperBound(0)
-            Temporary = Temporary & " " & List(x)
+        For x = 9 To Fields.GetUpperBound(0)
+            Name = Name & " " & Fields(x)
         Next x
 
-        Return Temporary
+        Return Name
     End Function
 
     'Funzione che verifica l'esistenza del thread

@@ -29,7 +29,7 @@ Public Class FrmAddressBook
         Next
     End Sub
 
-    Private Sub FrmFTPResources_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub FrmAddressBook_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         GlobalData.ShowWorklist(Me)
     End Sub
 
@@ -115,9 +115,9 @@ Public Class FrmAddressBook
     End Sub
 
     Private Sub DeleteActions()
-        Dim SourcePos As Integer = LstAddr.SelectedIndex
-        GlobalData.AddressBook.RemoveAt(SourcePos)
-        LstAddr.Items.RemoveAt(SourcePos)
+        Dim Index As Integer = LstAddr.SelectedIndex
+        GlobalData.AddressBook.RemoveAt(Index)
+        LstAddr.Items.RemoveAt(Index)
         ' A delete is written to disk at once, while an added or edited entry is kept only in
         ' memory until Save.
         SaveAddresses()
@@ -125,10 +125,10 @@ Public Class FrmAddressBook
         If LstAddr.Items.Count > 0 Then
             ' If the last row was removed, select the new last row. With 3 rows, deleting index 2
             ' leaves 2 rows and selects index 1.
-            If SourcePos = LstAddr.Items.Count Then
-                LstAddr.SelectedIndex = SourcePos - 1
+            If Index = LstAddr.Items.Count Then
+                LstAddr.SelectedIndex = Index - 1
             Else
-                LstAddr.SelectedIndex = SourcePos
+                LstAddr.SelectedIndex = Index
             End If
 
             PopulateText()
@@ -150,22 +150,22 @@ Public Class FrmAddressBook
     End Sub
 
     Private Function Apply() As Boolean
-        Dim SelectedSource As Integer = LstAddr.SelectedIndex
+        Dim Index As Integer = LstAddr.SelectedIndex
 
         If DataIsValid() Then
             ' This must run before the list row and AddressBook are overwritten. It compares the
-            ' typed text with the old list text, and UpdateMailWorksUsingSource reads the old
+            ' typed text with the old list text, and UpdateMailWorksUsingAddress reads the old
             ' address from AddressBook.
             CheckWorks()
 
             ' Replacing the item text can raise SelectedIndexChanged. The bypass stops
             ' PopulateText from overwriting the boxes before they are copied into the entry below.
             BypassList = True
-            LstAddr.Items(SelectedSource) = TxtAddress.Text
+            LstAddr.Items(Index) = TxtAddress.Text
             BypassList = False
-            GlobalData.AddressBook(SelectedSource).Address = TxtAddress.Text
-            GlobalData.AddressBook((SelectedSource)).NameCompany = TxtName.Text
-            GlobalData.AddressBook((SelectedSource)).OtherInfo = TxtInfo.Text
+            GlobalData.AddressBook(Index).Address = TxtAddress.Text
+            GlobalData.AddressBook((Index)).NameCompany = TxtName.Text
+            GlobalData.AddressBook((Index)).OtherInfo = TxtInfo.Text
             Return True
         End If
 
@@ -214,12 +214,12 @@ Public Class FrmAddressBook
             response = MsgBox(Message, MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation)
 
             If response = MsgBoxResult.Yes Then
-                UpdateMailWorksUsingSource()
+                UpdateMailWorksUsingAddress()
             End If
         End If
     End Sub
 
-    Private Sub UpdateMailWorksUsingSource()
+    Private Sub UpdateMailWorksUsingAddress()
         Dim Target As String = GlobalData.AddressBook(LstAddr.SelectedIndex).Address
         For x As Integer = 0 To GlobalData.MailWorks.Count - 1
             If GlobalData.MailWorks(x).HasRecipient(Target) Then

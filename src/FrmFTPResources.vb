@@ -6,7 +6,7 @@ Public Class FrmFTPResources
 
 #Region "Events"
 
-    Private Sub FrmFTPsources_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FrmFTPResources_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         PrepareGrid()
         If FTPSources.Count > 0 Then
             PopulateGrid()
@@ -46,12 +46,12 @@ Public Class FrmFTPResources
     End Sub
 
     Private Sub DrawState()
-        Dim drawname As String
+        Dim SourceName As String
         For i As Integer = 0 To GrdSources.Rows.Count - 1
-            drawname = GrdSources.Item("Source", i).Value
+            SourceName = GrdSources.Item("Source", i).Value
             ' An empty name marks a row added but not yet saved. It is drawn white and never
             ' counted as used.
-            If drawname <> "" Then
+            If SourceName <> "" Then
                 If FTPSources(i).IsUsedByThreads Then
                     DrawRowState(GrdSources, Color.Red, i)
                     ' The hidden Used column caches the thread state so the timer can read it for
@@ -72,7 +72,7 @@ Public Class FrmFTPResources
         ShowWorklist(Me)
     End Sub
 
-    Private Sub FrmFTPsources_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FrmFTPResources_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' Refreshes the panel so it shows names changed or deleted in this window.
         FTPSources = SavedEntries(FTPSources, Function(S) S.Name)
         FrmPanel.PopulateFTPSourcesCombo()
@@ -155,12 +155,12 @@ Public Class FrmFTPResources
 
     'Cancella l'elemento selezionato
     Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
-        Dim outsel As Integer
+        Dim Answer As Integer
         If GrdSources.Rows.Count > 0 Then
             ' A row that was never saved has no name and is removed without asking.
             If Not GrdSources.Item("Source", GrdSources.SelectedRows(0).Index).Value = "" Then
-                outsel = MsgBox("Are you sure to delete this source?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-                If outsel = MsgBoxResult.Yes Then
+                Answer = MsgBox("Are you sure to delete this source?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+                If Answer = MsgBoxResult.Yes Then
                     DeleteActions()
                 End If
             Else
@@ -172,13 +172,13 @@ Public Class FrmFTPResources
     'Cancella la sorgente e eseleziona l'elemento successivo
     Private Sub DeleteActions()
         If FTPSources(GrdSources.SelectedRows(0).Index).IsUsedByWorks() Then
-            Dim outsel As Integer
+            Dim Answer As Integer
             Dim message As String
             message = "The selected resource are currently in use by at least one FTP work." & vbCrLf
             message = message & "Works using this resource will be stopped."
             message = message & "Do you want to continue?"
-            outsel = MsgBox(message, MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo)
-            If outsel = MsgBoxResult.Yes Then
+            Answer = MsgBox(message, MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo)
+            If Answer = MsgBoxResult.Yes Then
                 ' Stopping works must come before DeleteSelectedSource, because the match reads
                 ' the name of the selected source, which is gone after removal.
                 StopUploadWorksUsingSource()
@@ -215,10 +215,10 @@ Public Class FrmFTPResources
     End Sub
 
     Private Sub DeleteSelectedSource()
-        Dim outsel As Integer
-        outsel = GrdSources.SelectedRows(0).Index
-        FTPSources.RemoveAt(outsel)
-        GrdSources.Rows.RemoveAt(outsel)
+        Dim Index As Integer
+        Index = GrdSources.SelectedRows(0).Index
+        FTPSources.RemoveAt(Index)
+        GrdSources.Rows.RemoveAt(Index)
         ' Deletion is written to the XML file at once, while an added entry is only written when
         ' Save succeeds.
         SaveSources()
@@ -226,10 +226,10 @@ Public Class FrmFTPResources
             ' Keeps the selection at the same position, or moves it up one when the last row was
             ' removed. For example, with 3 rows, deleting index 2 leaves 2 rows, so row 1 is
             ' selected.
-            If outsel = GrdSources.Rows.Count Then
-                GrdSources.Rows(outsel - 1).Selected = True
+            If Index = GrdSources.Rows.Count Then
+                GrdSources.Rows(Index - 1).Selected = True
             Else
-                GrdSources.Rows(outsel).Selected = True
+                GrdSources.Rows(Index).Selected = True
             End If
             PopulateText()
         Else
@@ -249,17 +249,17 @@ Public Class FrmFTPResources
 
     'Effettuano il salvataggio della sorgente
     Private Function Apply() As Boolean
-        Dim outsel As Integer
-        outsel = GrdSources.SelectedRows(0).Index
+        Dim Index As Integer
+        Index = GrdSources.SelectedRows(0).Index
         If DataIsValid() Then
             If CheckWorks() Then
                 ' The grid cell is updated as well, because CheckWorks compares the next edit
                 ' against it.
-                GrdSources.Item("Source", outsel).Value = TxtName.Text
-                FTPSources(outsel).Name = TxtName.Text
-                FTPSources(outsel).Address = TxtAddress.Text
-                FTPSources(outsel).UserName = TxtUsername.Text
-                FTPSources(outsel).Password = TxtPassword.Text
+                GrdSources.Item("Source", Index).Value = TxtName.Text
+                FTPSources(Index).Name = TxtName.Text
+                FTPSources(Index).Address = TxtAddress.Text
+                FTPSources(Index).UserName = TxtUsername.Text
+                FTPSources(Index).Password = TxtPassword.Text
                 FrmPanel.PopulateFTPSourcesCombo()
                 AdjustPanel()
                 Return True
@@ -304,19 +304,19 @@ Public Class FrmFTPResources
         ' rename and works are left untouched.
         If Not TxtName.Text = GrdSources.Item("Source", GrdSources.SelectedRows(0).Index).Value Then
             If FTPSources(GrdSources.SelectedRows(0).Index).IsUsedByWorks Then
-                Dim outsel As Integer
+                Dim Answer As Integer
                 Dim message As String
                 message = "The selected resource are currently in use by at least one FTP work." & vbCrLf
                 message = message & "If you want to update this resource name on all works that are using it choose Yes." & vbCrLf
                 message = message & "If you want to leave those works without FTP resource and stop them choose No."
-                outsel = MsgBox(message, MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel)
-                If outsel = MsgBoxResult.Yes Then
+                Answer = MsgBox(message, MsgBoxStyle.Exclamation + MsgBoxStyle.YesNoCancel)
+                If Answer = MsgBoxResult.Yes Then
                     ' The match uses the old name still held in FTPSources, so these updates must
                     ' run before Apply overwrites Name. Otherwise no work would match.
                     UpdateUploadWorksUsingSource()
                     UpdateDownloadWorksUsingSource()
                     Return True
-                ElseIf outsel = MsgBoxResult.No Then
+                ElseIf Answer = MsgBoxResult.No Then
                     StopUploadWorksUsingSource()
                     StopDownloadWorksUsingSource()
                     Return True

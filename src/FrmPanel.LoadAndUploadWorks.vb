@@ -221,7 +221,7 @@ Partial Public Class FrmPanel
 
         Select Case m.Msg
             Case WM_NCACTIVATE
-                If Not AppDisactivating And OnlyPanelShown Then
+                If Not AppDeactivating And OnlyPanelShown Then
                     ' Forces the activation flag on before the default handler draws the caption.
                     m.WParam = 1
                 End If
@@ -230,12 +230,12 @@ Partial Public Class FrmPanel
                 ' A non-zero wParam means this application is being activated; zero means another
                 ' application is taking focus.
                 If m.WParam = 1 Then
-                    AppDisactivating = False
+                    AppDeactivating = False
                     If OnlyPanelShown Then
                         SendMessage(Me.Handle, WM_NCACTIVATE, 1, 0)
                     End If
                 Else
-                    AppDisactivating = True
+                    AppDeactivating = True
                     ' Sends an inactive caption message so the forced-active drawing above cannot
                     ' leave a highlighted caption after the app loses focus.
                     SendMessage(Me.Handle, WM_NCACTIVATE, 0, 0)
@@ -272,7 +272,7 @@ Partial Public Class FrmPanel
 
     End Sub
 
-    Private Sub panel_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FrmPanel_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         ComboToolTip.Dispose()
 

@@ -323,7 +323,7 @@ Partial Public Class FrmPanel
             ' Matching against an empty string is only a way to make Regex parse the pattern; a
             ' malformed one throws here.
             Regex.IsMatch(Target, Exp)
-        Catch Exception As Exception
+        Catch ex As Exception
             Return RegexpTypes.Invalid
         End Try
 
@@ -386,7 +386,7 @@ Partial Public Class FrmPanel
     Private Sub GenerateFTPWorkThreads(ByVal Work As FTPWork, ByVal Type As Char)
         Dim Files As ReadOnlyCollection(Of String)
         Dim Entry As FTPThread
-        Dim FilesToDouwnload As New Collection(Of String)
+        Dim FilesToDownload As New Collection(Of String)
         Dim GenerateCont As Integer = 0
 
 
@@ -429,13 +429,13 @@ Partial Public Class FrmPanel
         Else
             ' A pattern made only of ^name$ alternatives yields one download entry per named file.
             ' Any other pattern needs a server listing first.
-            If IsSingleFileRegexp(Work.Pattern, FilesToDouwnload) Then
+            If IsSingleFileRegexp(Work.Pattern, FilesToDownload) Then
 
                 ' Genero n sottothread in base al numero di file da scaricare
-                If FilesToDouwnload.Count <= CurrentSettings.MaxThreadPerTask Then
-                    For Cont As Integer = 0 To FilesToDouwnload.Count - 1
+                If FilesToDownload.Count <= CurrentSettings.MaxThreadPerTask Then
+                    For Cont As Integer = 0 To FilesToDownload.Count - 1
 
-                        Entry = New FTPDownloadThread(Me, Work.Name, FilesToDouwnload.Item(Cont))
+                        Entry = New FTPDownloadThread(Me, Work.Name, FilesToDownload.Item(Cont))
 
                         If Not Entry.Exists Then
                             FTPDownloadThreads.Add(Entry)
@@ -607,7 +607,7 @@ Partial Public Class FrmPanel
 
         Dim barStatus As String
         Dim sendingStatus As String
-        Dim restart As Integer
+        Dim LastAttempt As Integer
         Dim Sender As SmtpClient
         Dim Message As String
 
@@ -615,7 +615,7 @@ Partial Public Class FrmPanel
 
         Dim Mail As New MailMessage
         Dim Ret As Boolean
-        Dim Queue As Boolean = True
+        Dim LeavesQueue As Boolean = True
         Dim MailFileName As String
         Dim CurrWork As MailWork
         Dim Server As SMTPServer
@@ -712,11 +712,11 @@ Partial Public Class FrmPanel
                 Else
                     ' A retry appends the same object to the end of MailThreads. The Remove further
                     ' down takes out only the first occurrence, which is the original slot, so the net
-                    ' effect is that the entry moves to the back of the queue. Queue = False keeps the
-                    ' file where it is until a later attempt ends.
+                    ' effect is that the entry moves to the back of the queue. LeavesQueue = False
+                    ' keeps the file where it is until a later attempt ends.
                     CType(Data, MailThread).Block()
                     MailThreads.Add(CType(Data, MailThread))
-                    Queue = False
+                    LeavesQueue = False
                 End If
             Else
                 CurrWork.NotifyFileSending()
@@ -730,14 +730,14 @@ Partial Public Class FrmPanel
 
 
             ' Rimuovo comunque dalle threads perchè la funzione è finita
-            restart = MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber
+            LastAttempt = MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber
 
             MailThreads.Remove(CType(Data, MailThread))
             ' This frees a running slot so CheckMailList or CheckFTPList can start another worker on a
             ' later tick.
             ActiveThreads = ActiveThreads - 1
 
-            If Queue Then
+            If LeavesQueue Then
                 ' The file stays in place while any other queued entry still carries the same
                 ' FileName, so the last entry to finish for that file does the post action.
                 If Not ExistsMailThreads((CType(Data, MailThread)).FileName) Then
@@ -746,10 +746,10 @@ Partial Public Class FrmPanel
                     ' vado avanti con lo spostamento/cancellazione file
                     Select Case CurrWork.PostAction
                         Case PostActions.Delete
-                            ' restart is at most FailedAttempts only after a successful send, so an
-                            ' exhausted file is never deleted. The Move branch has no such check and
-                            ' moves it either way.
-                            If restart <= CurrWork.FailedAttempts Then
+                            ' LastAttempt is at most FailedAttempts only after a successful send, so
+                            ' an exhausted file is never deleted. The Move branch has no such check
+                            ' and moves it either way.
+                            If LastAttempt <= CurrWork.FailedAttempts Then
                                 Try
                                     My.Computer.FileSystem.DeleteFile((CType(Data, MailThread)).FileName)
                                     Message = Message & vbCrLf & "File deleted - " & sendingStatus

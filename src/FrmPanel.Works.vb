@@ -536,7 +536,7 @@ Partial Public Class FrmPanel
         End If
     End Sub
 
-    Private Sub CmbFTPDWSource_ChangeSelectionOnDropdown(ByVal Index As Integer) Handles CmbFTPDwSource.ChangeSelectionOnDropdown
+    Private Sub CmbFTPDwSource_ChangeSelectionOnDropdown(ByVal Index As Integer) Handles CmbFTPDwSource.ChangeSelectionOnDropdown
         Dim ComboMousePosition As New Point(CmbFTPDwSource.PointToClient(Cursor.Position))
         Dim PositionSmall As New Point(ComboMousePosition.X, ComboMousePosition.Y + Me.Cursor.Size.Height - 10)
 
@@ -547,7 +547,7 @@ Partial Public Class FrmPanel
         ComboToolTip.Show(FTPSources(Index).Address, CmbFTPDwSource, PositionSmall, 1000)
     End Sub
 
-    Private Sub CmbFTPDWSource_DropDownClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbFTPDwSource.DropDownClosed
+    Private Sub CmbFTPDwSource_DropDownClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbFTPDwSource.DropDownClosed
         ComboToolTip.Hide(CmbFTPDwSource)
     End Sub
 

@@ -112,7 +112,7 @@ Partial Public Class FrmPanel
     Private TestedBox As TextBox
     Private BypassList As Boolean
 
-    Private AppDisactivating As Boolean = False
+    Private AppDeactivating As Boolean = False
     Private ComboPrevIndex As Integer = -1
     ' Round-robin position of QueueConsumer_Tick: 0 upload, 1 download, 2 mail.
     Private QueueCurrent As Integer = 0

@@ -79,7 +79,7 @@ Public Class FrmSMTPServers
         End Try
         Return False
     End Function
-    Private Sub FrmFTPResources_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub FrmSMTPServers_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ShowWorklist(Me)
     End Sub
 
@@ -188,14 +188,14 @@ Public Class FrmSMTPServers
             If response = MsgBoxResult.Yes Then
                 ' Must run before DeleteSelectedServer, because it reads the name from the
                 ' selected row and list entry, which the delete removes.
-                StopMailWorksUsingSource()
+                StopMailWorksUsingServer()
                 DeleteSelectedServer()
                 FrmPanel.PopulateSMTPServersCombo()
                 FrmPanel.PopulateMailText()
             End If
         End If
     End Sub
-    Private Sub StopMailWorksUsingSource()
+    Private Sub StopMailWorksUsingServer()
         Dim i As Int32
         For i = 0 To MailWorks.Count - 1 Step 1
             If MailWorks(i).Server = SMTPServers(GrdServers.SelectedRows(0).Index).Name Then
@@ -329,10 +329,10 @@ Public Class FrmSMTPServers
                 ' Any other answer than Yes or No, such as Cancel, returns False and the save is
                 ' abandoned.
                 If response = MsgBoxResult.Yes Then
-                    UpdateMailWorksUsingSource()
+                    UpdateMailWorksUsingServer()
                     Return True
                 ElseIf response = MsgBoxResult.No Then
-                    StopMailWorksUsingSource()
+                    StopMailWorksUsingServer()
                     Return True
                 Else
                     Return False
@@ -344,7 +344,7 @@ Public Class FrmSMTPServers
             Return True
         End If
     End Function
-    Private Sub UpdateMailWorksUsingSource()
+    Private Sub UpdateMailWorksUsingServer()
         Dim i As Int32
         For i = 0 To MailWorks.Count - 1 Step 1
             ' Matches on the stored name, which is still the old one here because Apply writes the

@@ -48,11 +48,11 @@ Public Class FrmWorkList
         ' The / operator gives a Double, which is rounded to even when assigned to Integer.
         ' Example: a panel at X 100 and 700 wide with a form 673 wide gives 100 + 13.5, stored as
         ' 114.
-        Dim TopD As Integer = FrmPanel.Location.X + ((FrmPanel.Width - Width) / 2)
+        Dim DockedLeft As Integer = FrmPanel.Location.X + ((FrmPanel.Width - Width) / 2)
         ' The form's top edge sits at the panel's bottom edge, so the list hangs directly below
         ' it.
-        Dim TopS As Integer = FrmPanel.Location.Y + FrmPanel.Height
-        Me.SetDesktopLocation(TopD, TopS)
+        Dim DockedTop As Integer = FrmPanel.Location.Y + FrmPanel.Height
+        Me.SetDesktopLocation(DockedLeft, DockedTop)
     End Sub
 
     Private Sub FrmWorkList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -168,7 +168,7 @@ Public Class FrmWorkList
 
     End Sub
 
-    Private Sub FrmWorklist_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FrmWorkList_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Activating this list puts the panel at the top of the Z order without activating,
         ' moving or resizing it. The SWP flags are separate bits, so +
         ' combines them like Or.

@@ -221,17 +221,17 @@ Module GlobalData
         Dim MyRec As Rectangle
         ' The bitmap is one pixel shorter than the cell. The ellipse is inset 5 px left and right
         ' and 3 px top and bottom: a 40x20 cell gives a 40x19 bitmap and a 30x13 ellipse at (5,3).
-        Dim E As New Bitmap(State.Size.Width, State.Size.Height - 1)
-        Dim MyGraphics As Graphics = Graphics.FromImage(E)
+        Dim StateImage As New Bitmap(State.Size.Width, State.Size.Height - 1)
+        Dim MyGraphics As Graphics = Graphics.FromImage(StateImage)
 
-        MyRec = New Rectangle(5, 3, E.Width - 10, E.Height - 6)
+        MyRec = New Rectangle(5, 3, StateImage.Width - 10, StateImage.Height - 6)
 
         Dim MyBrush As New System.Drawing.Drawing2D.LinearGradientBrush(MyRec, MainColor, _
             ControlPaint.Light(MainColor, 25.0F), Drawing2D.LinearGradientMode.ForwardDiagonal)
 
         MyGraphics.FillEllipse(MyBrush, MyRec)
         ' The cell keeps the bitmap, so only the graphics and brush are disposed.
-        State.Value = E
+        State.Value = StateImage
 
         MyGraphics.Dispose()
         MyBrush.Dispose()

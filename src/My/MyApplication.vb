@@ -17,7 +17,7 @@ Namespace My
         End Sub
 
         Private Sub LoadSettings()
-            GlobalData.CurrentSettings = New Seismonet.ProgramSettings()
+            GlobalData.CurrentSettings = New SEISMONET.ProgramSettings()
             GlobalData.LoadObjectFromXml(GlobalData.CurrentSettings, GlobalData.FileNames.Settings)
         End Sub
 
