@@ -45,8 +45,7 @@ Public Class FTPDownloadThread
         Dim FileDownloaded As Boolean = False
 
         ThreadStatusString = "Work: " & ParentWork & "; File: " & RemoteFile
-        LogString = ThreadStatusString
-        LogString = "Download started - " & LogString
+        LogString = "Download started - " & ThreadStatusString
 
         Try
             'Inizializza l'FTPClient

@@ -24,8 +24,7 @@ Public Class FTPListingThread
         Dim LogString As String
 
         ThreadStatusString = "Work: " & ParentWork
-        LogString = ThreadStatusString
-        LogString = "Listing started - " & LogString
+        LogString = "Listing started - " & ThreadStatusString
 
         MyForm.Invoke(ChangeDownloadStatusBarFromThread, New Object() {"Listing started - " & ThreadStatusString})
         ' Two-step progress: 1 while waiting for the server, 2 once the whole listing is read.

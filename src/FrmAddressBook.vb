@@ -71,12 +71,8 @@ Public Class FrmAddressBook
     ''' <summary>
     ''' Turns bare LF characters into CRLF so the multiline box shows the line breaks; a CRLF stays.
     ''' </summary>
-    Private Function AdjustMultiline(ByVal InStr As String) As String
-        Dim Bsp(0) As Byte
-        Bsp(0) = 10
-        Dim sep = System.Text.Encoding.ASCII.GetChars(Bsp)
-
-        Return InStr.Replace(vbCrLf, New [String](sep)).Replace(New [String](sep), vbCrLf)
+    Private Function AdjustMultiline(ByVal Text As String) As String
+        Return Text.Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
     End Function
 
     Private Sub LstAddr_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LstAddr.SelectedIndexChanged
@@ -164,8 +160,8 @@ Public Class FrmAddressBook
             LstAddr.Items(Index) = TxtAddress.Text
             BypassList = False
             GlobalData.AddressBook(Index).Address = TxtAddress.Text
-            GlobalData.AddressBook((Index)).NameCompany = TxtName.Text
-            GlobalData.AddressBook((Index)).OtherInfo = TxtInfo.Text
+            GlobalData.AddressBook(Index).NameCompany = TxtName.Text
+            GlobalData.AddressBook(Index).OtherInfo = TxtInfo.Text
             Return True
         End If
 
@@ -209,8 +205,8 @@ Public Class FrmAddressBook
         LstAddr.Items(LstAddr.SelectedIndex) <> "" AndAlso _
         GlobalData.AddressBook(LstAddr.SelectedIndex).IsUsed Then
             Dim response As Integer
-            Dim Message As String = "The selected address are currently in use by at least one mail work." & Chr(13) & Chr(10)
-            Message &= "Do you want to update this address on all works that are using it?" & Chr(13) & Chr(10)
+            Dim Message As String = "The selected address are currently in use by at least one mail work." & vbCrLf
+            Message &= "Do you want to update this address on all works that are using it?" & vbCrLf
             response = MsgBox(Message, MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation)
 
             If response = MsgBoxResult.Yes Then

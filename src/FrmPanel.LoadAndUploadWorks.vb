@@ -1,8 +1,6 @@
 Imports System.Net.Mail
 Imports System.Drawing.Drawing2D
 Imports System.Collections.ObjectModel
-Imports SEISMONET.FTPWorks
-Imports SEISMONET.WorkLister
 
 Partial Public Class FrmPanel
     Inherits System.Windows.Forms.Form

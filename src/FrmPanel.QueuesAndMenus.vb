@@ -629,7 +629,7 @@ Partial Public Class FrmPanel
         Sender = New SmtpClient(Server.Address, Server.Port)
         MailFileName = System.IO.Path.GetFileName(CType(Data, MailThread).FileName)
 
-        sendingStatus = "Work:" & CType(Data, MailThread).ParentWork & "; File: " & Data.FileName &
+        sendingStatus = "Work:" & CType(Data, MailThread).ParentWork & "; File: " & CType(Data, MailThread).FileName &
             "; Recipient: " & CType(Data, MailThread).Recipient
         barStatus = "Work: " & CType(Data, MailThread).ParentWork & "; File: " & MailFileName &
             "; Recipient: " & CType(Data, MailThread).Recipient
@@ -666,7 +666,7 @@ Partial Public Class FrmPanel
         ' gone. Send failures are caught by the inner one, and all paths fall through to the retry
         ' logic with Ret = False.
         Try
-            Mail.Attachments.Add(New Attachment((CType(Data, MailThread)).FileName))
+            Mail.Attachments.Add(New Attachment(CType(Data, MailThread).FileName))
             Try
                 ' This code runs on a background thread, so status bar updates go through Invoke
                 ' onto the UI thread.
@@ -701,9 +701,9 @@ Partial Public Class FrmPanel
             If Not Ret Then
                 ' Non si è verificato un successo
 
-                MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber += 1
+                CType(Data, MailThread).AttemptNumber += 1
 
-                If MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber > CurrWork.FailedAttempts Then
+                If CType(Data, MailThread).AttemptNumber > CurrWork.FailedAttempts Then
                     ' Tolgo dalla coda
                     Message &= vbCrLf & "Max attempts limit reached - " & sendingStatus
 
@@ -730,7 +730,7 @@ Partial Public Class FrmPanel
 
 
             ' Rimuovo comunque dalle threads perchè la funzione è finita
-            LastAttempt = MailThreads.Item(MailThreads.IndexOf(CType(Data, MailThread))).AttemptNumber
+            LastAttempt = CType(Data, MailThread).AttemptNumber
 
             MailThreads.Remove(CType(Data, MailThread))
             ' This frees a running slot so CheckMailList or CheckFTPList can start another worker on a
@@ -740,7 +740,7 @@ Partial Public Class FrmPanel
             If LeavesQueue Then
                 ' The file stays in place while any other queued entry still carries the same
                 ' FileName, so the last entry to finish for that file does the post action.
-                If Not ExistsMailThreads((CType(Data, MailThread)).FileName) Then
+                If Not ExistsMailThreads(CType(Data, MailThread).FileName) Then
                     ' Non devo togliere il file dalla cartella se ci sono tentativi ancora aperti
                     ' per quel file, o se la cosa è a nuova coda
                     ' vado avanti con lo spostamento/cancellazione file
@@ -751,7 +751,7 @@ Partial Public Class FrmPanel
                             ' and moves it either way.
                             If LastAttempt <= CurrWork.FailedAttempts Then
                                 Try
-                                    My.Computer.FileSystem.DeleteFile((CType(Data, MailThread)).FileName)
+                                    My.Computer.FileSystem.DeleteFile(CType(Data, MailThread).FileName)
                                     Message = Message & vbCrLf & "File deleted - " & sendingStatus
                                     CurrWork.CancelFromKnownFiles(CType(Data, MailThread).FileName)
 
@@ -764,7 +764,7 @@ Partial Public Class FrmPanel
 
                         Case PostActions.Move
                             Try
-                                My.Computer.FileSystem.MoveFile((CType(Data, MailThread)).FileName, CurrWork.MoveFolder & "\" &
+                                My.Computer.FileSystem.MoveFile(CType(Data, MailThread).FileName, CurrWork.MoveFolder & "\" &
                                                                 System.IO.Path.GetFileName(CType(Data, MailThread).FileName))
                                 Message = Message & vbCrLf & "File moved - " & sendingStatus
                                 CurrWork.CancelFromKnownFiles(CType(Data, MailThread).FileName)

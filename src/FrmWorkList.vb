@@ -6,14 +6,11 @@ Imports System.Collections.ObjectModel
 ''' </summary>
 Public Class FrmWorkList
 
-    ''' <summary>
-    ''' Held in CurrentSlideDirection as an Integer.
-    ''' </summary>
     Private Enum SlideDirection
         Hide
         Show
     End Enum
-    Private CurrentSlideDirection As Integer
+    Private CurrentSlideDirection As SlideDirection
     Private Const SlideGranularity As Integer = 25
     Private Const SlideStep As Integer = 10
     Private Const ColToFlash As Integer = 1
