@@ -697,7 +697,7 @@ Public Class FrmWorkList
 
     Private Sub PopulateFTPThread(ByVal Type As Char)
 
-        Dim ReturnValue, NumOfThreads As Integer
+        Dim RowsUsed, NumOfThreads As Integer
 
         ' Drawing, blanking and colouring all run under FTPLock, so ColorThreadRows looks up the
         ' same ThreadIds that were just drawn.
@@ -706,14 +706,14 @@ Public Class FrmWorkList
             Select Case Type
                 Case FTPTypes.Upload
 
-                    ReturnValue = DrawFTPThreads(GlobalData.FTPUploadThreads, Type)
+                    RowsUsed = DrawFTPThreads(GlobalData.FTPUploadThreads, Type)
                     NumOfThreads = GlobalData.FTPUploadThreads.Count
                 Case FTPTypes.Download
                     If Not ShowListing Then
-                        ReturnValue = DrawFTPThreads(GlobalData.FTPDownloadThreads, Type)
+                        RowsUsed = DrawFTPThreads(GlobalData.FTPDownloadThreads, Type)
                         NumOfThreads = GlobalData.FTPDownloadThreads.Count
                     Else
-                        ReturnValue = DrawFTPThreads(GlobalData.FTPListingThreads, FTPTypes.Listing)
+                        RowsUsed = DrawFTPThreads(GlobalData.FTPListingThreads, FTPTypes.Listing)
                         NumOfThreads = GlobalData.FTPListingThreads.Count
                     End If
 
@@ -721,7 +721,7 @@ Public Class FrmWorkList
 
             ' Counts every thread in the list, active or not.
             LbLQueue.Text = NumOfThreads.ToString
-            CleanRows(ReturnValue)
+            CleanRows(RowsUsed)
             ColorThreadRows()
 
         End SyncLock
