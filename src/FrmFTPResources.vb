@@ -217,8 +217,9 @@ Public Class FrmFTPResources
     Private Sub DeleteSelectedSource()
         Dim Index As Integer
         Index = GrdSources.SelectedRows(0).Index
-        FTPSources.RemoveAt(Index)
+        ' The row goes first: its removal shows the next row, read from the list by its former index.
         GrdSources.Rows.RemoveAt(Index)
+        FTPSources.RemoveAt(Index)
         ' Deletion is written to the XML file at once, while an added entry is only written when
         ' Save succeeds.
         SaveSources()

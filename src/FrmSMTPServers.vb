@@ -210,8 +210,9 @@ Public Class FrmSMTPServers
     End Sub
     Private Sub DeleteSelectedServer()
         Dim index As Int32 = GrdServers.SelectedRows(0).Index
-        SMTPServers.RemoveAt(index)
+        ' The row goes first: its removal shows the next row, read from the list by its former index.
         GrdServers.Rows.RemoveAt(index)
+        SMTPServers.RemoveAt(index)
         ' Deletion is written to SMTPServers.xml at once, not on Save.
         SaveServers()
         If GrdServers.Rows.Count > 0 Then

@@ -112,4 +112,21 @@ Public Class ResourceDialogTests
         Assert.Equal({"Relay"}, SMTPServers.Select(Function(S) S.Name))
         Assert.Equal({"Relay"}, Ui.Run(Function() Panel.CmbMailServer.Items.Cast(Of String).ToList()))
     End Sub
+
+    <Fact>
+    Public Sub DeletingTheFirstOfTwoRowsShowsTheOneLeft()
+        Save(New Collection(Of FTPSource) From {New FTPSource With {.Name = "Second"}, New FTPSource With {.Name = "Local"}}, FileNames.FtpSources)
+        Save(New Collection(Of SMTPServer) From {New SMTPServer With {.Name = "SMTP2"}, New SMTPServer With {.Name = "SMTP1"}}, FileNames.SMTPServers)
+        Program.Start()
+        Dim Resources As FrmFTPResources = Ui.Open(Of FrmFTPResources)(Panel.FTPSourcesToolStripMenuItem)
+        Assert.Equal("Are you sure to delete this source?", Ui.Press(Resources.CmdDelete))
+        Assert.Equal({"Local"}, Saved(Of FTPSource)(FileNames.FtpSources).Select(Function(S) S.Name))
+        Assert.Equal("Local", Ui.Run(Function() Resources.TxtName.Text))
+        Ui.CloseWith(Resources, Resources.CmdExit)
+
+        Dim Servers As FrmSMTPServers = Ui.Open(Of FrmSMTPServers)(Panel.SMTPServersToolStripMenuItem)
+        Assert.Equal("Are you sure to delete this server?", Ui.Press(Servers.CmdDelete))
+        Assert.Equal({"SMTP1"}, Saved(Of SMTPServer)(FileNames.SMTPServers).Select(Function(S) S.Name))
+        Assert.Equal("SMTP1", Ui.Run(Function() Servers.TxtName.Text))
+    End Sub
 End Class
